@@ -1,0 +1,20 @@
+using System.CodeDom.Compiler;
+using System.ComponentModel;
+using System.Resources;
+using System.Runtime.CompilerServices;
+using Microsoft.VisualBasic;
+using Microsoft.VisualBasic.ApplicationServices;
+using Microsoft.VisualBasic.CompilerServices;
+using Microsoft.VisualBasic.Devices;
+
+namespace My
+{
+	[GeneratedCode("MyTemplate", "8.0.0.0")]
+	[EditorBrowsable(EditorBrowsableState.Never)]
+	internal class MyApplication : ApplicationBase
+	{
+		public MyApplication()
+		{
+		}
+	}
+}

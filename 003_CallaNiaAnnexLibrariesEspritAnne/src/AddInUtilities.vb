@@ -1,0 +1,64 @@
+Imports System.IO
+Imports CallaNia.AnnexLibraries.UtilityAnnex
+Imports EspritCommands
+Public Class AddInUtilities
+
+#Region " Private declarations "
+
+    ''' <summary>
+    ''' The install path is the parent of the running application's folder, and the add-ins folder
+    ''' sits under it. Example: app folder X\Bin gives X and X\AddIns.
+    ''' </summary>
+    Private Shared ReadOnly progPath As String = My.Application.Info.DirectoryPath
+    Private Shared ReadOnly _EspritInstallPath As String = Directory.GetParent(progPath).FullName
+    Private Shared ReadOnly _AddInsBaseDirectory As String = Path.Combine(_EspritInstallPath, ShortFolderNameAddIns) '"C:\Programm\SW\ESPRIT\AddIns\"
+
+    ''' <summary>
+    ''' This is a constant, so its use in the shared field initialiser above does not depend on
+    ''' declaration order.
+    ''' </summary>
+    Private Const ShortFolderNameAddIns As String = "AddIns"
+
+#End Region ' End of Private declarations
+
+#Region " Properties "
+
+    Public Shared ReadOnly Property AddInsBaseDirectory As String
+        Get
+            Return _AddInsBaseDirectory
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Deletes the commands in the order the sequence yields them.
+    ''' </summary>
+    Public Shared Sub DeleteCommands(ByVal addIn As AddIn, ByVal commands As IEnumerable(Of Integer))
+        With addIn
+            For Each command As Integer In commands
+                .DeleteCommand(command)
+            Next
+        End With
+    End Sub
+
+    ''' <summary>
+    '''     Stores path to ESPRIT NC directory. Read-Only property.
+    ''' </summary>
+    Public Shared ReadOnly Property EspritInstallPath As String
+        Get
+            Return _EspritInstallPath
+        End Get
+    End Property
+
+#End Region
+
+    ''' <summary>
+    ''' Checks for the existence of a data folder associated with a particular Add-In name.
+    ''' </summary>
+    ''' <param name="addInName">The name of the Add-In</param>
+    ''' <param name="returnDataFolder">BY REFERENCE - a string that will be set with the full data folder path</param>
+    ''' <remarks>If the data folder exists, it will be added to the ESPRIT Open File Folder path, and set to shared</remarks>
+    Public Shared Function HasDataFolder(ByVal addInName As String, ByRef returnDataFolder As String) As Boolean
+        Return EspritAddInUtilities.HasDataFolder(addInName, returnDataFolder)
+    End Function
+
+End Class
