@@ -226,5 +226,30 @@ namespace CallaNia.AnnexLibraries
 		protected EspritAddIn()
 		{
 		}
+
+		/// <summary>
+		/// The add-in's own connection hub, which each add-in creates.
+		/// </summary>
+		protected abstract IConnectionManager ConnectionManager { get; }
+
+		public abstract string Description { get; }
+
+		public abstract string FriendlyName { get; }
+
+		public abstract string Name { get; }
+
+		protected abstract System.Globalization.CultureInfo ResourcesCulture { get; set; }
+
+		System.Globalization.CultureInfo IEspritAddIn.ResourcesCulture
+		{
+			get
+			{
+				return ResourcesCulture;
+			}
+			set
+			{
+				ResourcesCulture = value;
+			}
+		}
 	}
 }

@@ -8,6 +8,18 @@ namespace CallaNia.AnnexLibraries
     /// </summary>
     public interface IEspritAddIn : IDTExtensibility2
     {
+        #region Properties
+
+        string Name { get; }
+
+        string FriendlyName { get; }
+
+        System.Diagnostics.TraceLevel OutputWindowTraceLevel { get; }
+
+        System.Globalization.CultureInfo ResourcesCulture { get; set; }
+
+        #endregion
+
         #region Methods
 
         void LocalizeRegistration();
