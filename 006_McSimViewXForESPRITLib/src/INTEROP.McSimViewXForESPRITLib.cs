@@ -1,3 +1,4 @@
+using System;
 namespace McSimViewXForESPRITLib {
     [System.Runtime.InteropServices.ClassInterface(System.Runtime.InteropServices.ClassInterfaceType.None)]
     [System.Runtime.InteropServices.TypeLibType(System.Runtime.InteropServices.TypeLibTypeFlags.FHidden)]
@@ -200,5 +201,99 @@ namespace McSimViewXForESPRITLib {
         [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [System.Runtime.InteropServices.DispId(19)]
         void EnableEspritAxesColor(int bFlag);
+    }
+    /// <summary>
+    /// The control's source interface. The provider looks up its connection point by this IID in
+    /// Init. The control declares no events on it, so it has no members.
+    /// </summary>
+    [System.Runtime.InteropServices.ComImport()]
+    [System.Runtime.InteropServices.InterfaceType(System.Runtime.InteropServices.ComInterfaceType.InterfaceIsIDispatch)]
+    [System.Runtime.InteropServices.Guid("29F836A9-8382-4BCA-88AC-D6F652D9CA8B")]
+    [System.Runtime.InteropServices.TypeLibType(System.Runtime.InteropServices.TypeLibTypeFlags.FHidden | System.Runtime.InteropServices.TypeLibTypeFlags.FDispatchable)]
+    public interface _DMcSimViewXForESPRITEvents {
+    }
+    /// <summary>
+    /// The coclass interface: the default interface plus the events, created as McSimViewXForESPRITClass.
+    /// </summary>
+    [System.Runtime.InteropServices.ComImport()]
+    [System.Runtime.InteropServices.Guid("93AF9A1F-C127-497B-91B6-2472CD0326E5")]
+    [System.Runtime.InteropServices.CoClass(typeof(McSimViewXForESPRITClass))]
+    public interface McSimViewXForESPRIT : _DMcSimViewXForESPRIT, _DMcSimViewXForESPRITEvents_Event {
+    }
+    /// <summary>
+    /// The managed event side of the source interface; _DMcSimViewXForESPRITEvents_EventProvider implements it.
+    /// </summary>
+    [System.Runtime.InteropServices.ComEventInterface(typeof(_DMcSimViewXForESPRITEvents), typeof(_DMcSimViewXForESPRITEvents_EventProvider))]
+    [System.Runtime.InteropServices.ComVisible(false)]
+    [System.Runtime.InteropServices.TypeLibType(System.Runtime.InteropServices.TypeLibTypeFlags.FHidden)]
+    public interface _DMcSimViewXForESPRITEvents_Event {
+    }
+    internal sealed partial class _DMcSimViewXForESPRITEvents_EventProvider : global::McSimViewXForESPRITLib._DMcSimViewXForESPRITEvents_Event, System.IDisposable
+    {
+        private System.Runtime.InteropServices.ComTypes.IConnectionPointContainer m_ConnectionPointContainer;
+        private System.Collections.ArrayList m_aEventSinkHelpers;
+        private System.Runtime.InteropServices.ComTypes.IConnectionPoint m_ConnectionPoint;
+
+        private void Init()
+        {
+            System.Runtime.InteropServices.ComTypes.IConnectionPoint pICP = null;
+            // Guid(byte[]) needs exactly 16 bytes.
+            System.Guid g_IID_DMcSimViewXForESPRITEvents = new System.Guid(new byte[] {
+            0xa9,
+            0x36,
+            0xf8,
+            0x29,
+            0x82,
+            0x83,
+            0xca,
+            0x4b,
+            0x88,
+            0xac,
+            0xd6,
+            0xf6,
+            0x52,
+            0xd9,
+            0xca,
+            0x8b});
+            // A failed lookup comes back as an HRESULT, which interop raises as an exception, so
+            // Init stops before the sink list is created.
+            m_ConnectionPointContainer.FindConnectionPoint(ref g_IID_DMcSimViewXForESPRITEvents, out pICP);
+            m_ConnectionPoint = (System.Runtime.InteropServices.ComTypes.IConnectionPoint)pICP;
+            m_aEventSinkHelpers = new System.Collections.ArrayList();
+        }
+
+        public _DMcSimViewXForESPRITEvents_EventProvider(object pUnkContainer)
+        {
+            // Throws InvalidCastException if the object lacks IConnectionPointContainer. The
+            // connection point is looked up later, in Init, not here.
+            m_ConnectionPointContainer = (System.Runtime.InteropServices.ComTypes.IConnectionPointContainer)pUnkContainer;
+        }
+
+        partial void ReleaseConnectionPoint();
+
+        partial void ReleaseConnectionPoint()
+        {
+            lock (this)
+            {
+                // Init was never run, so nothing is advised and nothing is held.
+                if (m_ConnectionPoint == null)
+                {
+                    return;
+                }
+                foreach (_DMcSimViewXForESPRITEvents_SinkHelper sink in m_aEventSinkHelpers)
+                {
+                    m_ConnectionPoint.Unadvise(sink.m_dwCookie);
+                }
+                m_aEventSinkHelpers = null;
+                System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
+                m_ConnectionPoint = null;
+            }
+        }
+
+        public void Dispose()
+        {
+            ReleaseConnectionPoint();
+            System.GC.SuppressFinalize(this);
+        }
     }
 }
