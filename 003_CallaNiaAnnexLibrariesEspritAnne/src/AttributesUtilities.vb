@@ -653,7 +653,7 @@ Public Class AttributesUtilities
                     ' DirectCast needs the runtime object to be a TurningFeatureChain or it
                     ' throws InvalidCastException. Profile types other than chain profile and
                     ' groove fall through with attributes unchanged.
-                    Select Case DirectCast(graphicObject, Esprit.TurningFeatureChain).ProfileType
+                    Select Case DirectCast(CObj(graphicObject), Esprit.TurningFeatureChain).ProfileType
 
                         Case EspritConstants.espTurningFeatureProfileType.espTurningFeatureChainProfile
 

@@ -28,7 +28,7 @@ Public Class ComConversionUtilities
                            ByVal arc As Esprit.IArc) As ComArc
         ' The cast throws InvalidCastException unless the document arc is also a ComArc. The
         ' same rule holds for the other single-object ConvertToCom* methods.
-        Return Clone(Of ComArc)(CType(arc, ComArc))
+        Return ComGeometryUtilities.Clone(Of ComArc)(CType(arc, ComArc))
     End Function
 
     ''' <summary> Converts to Com Arc. </summary>
@@ -74,7 +74,7 @@ Public Class ComConversionUtilities
     ''' <returns> Com Circle. </returns>
     Public Shared Function ConvertToComCircle(
                            ByVal circle As Esprit.ICircle) As ComCircle
-        Return Clone(Of ComCircle)(CType(circle, ComCircle))
+        Return ComGeometryUtilities.Clone(Of ComCircle)(CType(circle, ComCircle))
     End Function
 
     ''' <summary> Converts to Com Line. </summary>
@@ -84,7 +84,7 @@ Public Class ComConversionUtilities
     ''' <returns> Com Line. </returns>
     Public Shared Function ConvertToComLine(
                            ByVal line As Esprit.ILine) As ComLine
-        Return Clone(Of ComLine)(CType(line, ComLine))
+        Return ComGeometryUtilities.Clone(Of ComLine)(CType(line, ComLine))
     End Function
 
     ''' <summary> Converts to Com Line. </summary>
@@ -106,7 +106,7 @@ Public Class ComConversionUtilities
     ''' <returns> Com Point. </returns>
     Public Shared Function ConvertToComPoint(
                            ByVal point As Esprit.IPoint) As ComPoint
-        Return Clone(Of ComPoint)(CType(point, ComPoint))
+        Return ComGeometryUtilities.Clone(Of ComPoint)(CType(point, ComPoint))
     End Function
 
     ''' <summary> Converts to Com Segment. </summary>
@@ -116,7 +116,7 @@ Public Class ComConversionUtilities
     ''' <returns> Com Segment. </returns>
     Public Shared Function ConvertToComSegment(
                            ByVal segment As Esprit.ISegment) As ComSegment
-        Return Clone(Of ComSegment)(CType(segment, ComSegment))
+        Return ComGeometryUtilities.Clone(Of ComSegment)(CType(segment, ComSegment))
     End Function
 
     ''' <summary> Converts to Com Geo Base. </summary>

@@ -99,7 +99,7 @@ Public Class ComGeometryUtilities
     ''' at run time.
     ''' </summary>
     Public Shared Function CComArc(Of T As EspritGeometryBase.ComGeoBase)(ByVal comArc As T) As EspritGeometry.ComArc
-        Return CType(comArc, EspritGeometry.ComArc)
+        Return CType(CObj(comArc), EspritGeometry.ComArc)
     End Function
     Public Shared Function CComArc(edgeGeometry As Object) As EspritGeometry.ComArc
         Return CType(edgeGeometry, EspritGeometry.ComArc)
@@ -109,32 +109,32 @@ Public Class ComGeometryUtilities
     ''' COM: Cast to ComCircle
     ''' </summary>
     Public Shared Function CComCircle(Of T As EspritGeometryBase.ComGeoBase)(ByVal comCircle As T) As EspritGeometry.ComCircle
-        Return CType(comCircle, EspritGeometry.ComCircle)
+        Return CType(CObj(comCircle), EspritGeometry.ComCircle)
     End Function
     Public Shared Function CComCircle(ByVal circle As Esprit.ICircle) As EspritGeometry.ComCircle
         Return CType(circle, EspritGeometry.ComCircle)
     End Function
 
     Public Shared Function CComComplexArc(Of T As EspritGeometryBase.ComGeoBase)(ByVal comComplexArc As T) As EspritGeometry.ComComplexArc
-        Return CType(comComplexArc, EspritGeometry.ComComplexArc)
+        Return CType(CObj(comComplexArc), EspritGeometry.ComComplexArc)
     End Function
 
     ''' <summary>
     ''' COM: Cast to ComCurve
     ''' </summary>
     Public Shared Function CComCurve(Of T As EspritGeometryBase.ComGeoBase)(ByVal comCurve As T) As EspritGeometry.ComCurve
-        Return CType(comCurve, EspritGeometry.ComCurve)
+        Return CType(CObj(comCurve), EspritGeometry.ComCurve)
     End Function
     Public Shared Function CComCurve(edgeGeometry As Object) As EspritGeometry.ComCurve
         Return CType(edgeGeometry, EspritGeometry.ComCurve)
     End Function
 
     Public Shared Function CComEllipse(Of T As EspritGeometryBase.ComGeoBase)(ByVal comEllipse As T) As EspritGeometry.ComEllipse
-        Return CType(comEllipse, EspritGeometry.ComEllipse)
+        Return CType(CObj(comEllipse), EspritGeometry.ComEllipse)
     End Function
 
     Public Shared Function CComEllipseArc(Of T As EspritGeometryBase.ComGeoBase)(ByVal comEllipseArc As T) As EspritGeometry.ComEllipseArc
-        Return CType(comEllipseArc, EspritGeometry.ComEllipseArc)
+        Return CType(CObj(comEllipseArc), EspritGeometry.ComEllipseArc)
     End Function
 
     Public Shared Function CComGeoBase(ByVal graphicObject As Esprit.IGraphicObject) As EspritGeometryBase.ComGeoBase
@@ -149,7 +149,7 @@ Public Class ComGeometryUtilities
     ''' COM: Cast to ComLine
     ''' </summary>
     Public Shared Function CComLine(Of T As EspritGeometryBase.ComGeoBase)(ByVal comLine As T) As EspritGeometry.ComLine
-        Return CType(comLine, EspritGeometry.ComLine)
+        Return CType(CObj(comLine), EspritGeometry.ComLine)
     End Function
     Public Shared Function CComLine(ByVal line As Esprit.ILine) As EspritGeometry.ComLine
         Return CType(line, EspritGeometry.ComLine)
@@ -159,7 +159,7 @@ Public Class ComGeometryUtilities
     ''' COM: Cast to ComPoint
     ''' </summary>
     Public Shared Function CComPoint(Of T As EspritGeometryBase.ComGeoBase)(ByVal comPoint As T) As EspritGeometry.ComPoint
-        Return CType(comPoint, EspritGeometry.ComPoint)
+        Return CType(CObj(comPoint), EspritGeometry.ComPoint)
     End Function
     Public Shared Function CComPoint(ByVal point As Esprit.IPoint) As EspritGeometry.ComPoint
         Return CType(point, EspritGeometry.ComPoint)
@@ -169,7 +169,7 @@ Public Class ComGeometryUtilities
     ''' COM: Cast to ComSegment
     ''' </summary>
     Public Shared Function CComSegment(Of T As EspritGeometryBase.ComGeoBase)(ByVal comSegment As T) As EspritGeometry.ComSegment
-        Return CType(comSegment, EspritGeometry.ComSegment)
+        Return CType(CObj(comSegment), EspritGeometry.ComSegment)
     End Function
     Public Shared Function CComSegment(edgeGeometry As Object) As EspritGeometry.ComSegment
         Return CType(edgeGeometry, EspritGeometry.ComSegment)
@@ -179,7 +179,7 @@ Public Class ComGeometryUtilities
     End Function
 
     Public Shared Function CComVector(Of T As EspritGeometryBase.ComGeoBase)(ByVal comVector As T) As EspritGeometry.ComVector
-        Return CType(comVector, EspritGeometry.ComVector)
+        Return CType(CObj(comVector), EspritGeometry.ComVector)
     End Function
 
     ''' <summary>
@@ -2690,7 +2690,7 @@ Public Class ComGeometryUtilities
     ''' </summary>
     Public Shared Function Reverse(vector As EspritGeometryBase.IComVector) As EspritGeometryBase.IComVector
         ' The vector is reversed on a clone, and the caller's vector keeps its direction.
-        Dim clonedVector As EspritGeometryBase.IComVector = Clone(vector)
+        Dim clonedVector As EspritGeometryBase.IComVector = Clone(CType(vector, EspritGeometryBase.ComGeoBase))
         clonedVector.Reverse()
         Return clonedVector
     End Function

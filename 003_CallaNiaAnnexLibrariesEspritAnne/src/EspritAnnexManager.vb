@@ -74,6 +74,38 @@ Partial Public NotInheritable Class EspritAnnexManager
   Private Shared _STL_Models As STL_Models
 
 #Region " BeforeDocumentCloseHandler methods "
+  ''' <summary>
+  ''' Detaches the closing document's events and drops the caches that belong to it.
+  ''' </summary>
+  Private Shared Sub BeforeDocumentCloseHandler()
+    If Document IsNot Nothing Then
+      RemoveHandler Document.BeforeDocumentSave, AddressOf Document_BeforeDocumentSave
+      RemoveHandler GraphicsCollection.OnCreate, AddressOf GraphicsCollection_OnCreate
+      RemoveHandler GraphicsCollection.OnDelete, AddressOf GraphicsCollection_OnDelete
+    End If
+    _OriginalKeysLastRecorded = Nothing
+    _STL_Models = Nothing
+    _SelectionsManager = Nothing
+  End Sub
+
+  ''' <summary>
+  ''' Starts the per-document state: new caches and SelectionsManager, the document's save and
+  ''' graphics collection events, and the original keys.
+  ''' </summary>
+  Private Shared Sub InitializeDocumentHandler(fileName As String)
+    _OriginalKeysLastRecorded = Nothing
+    _STL_Models = Nothing
+    _SelectionsManager = New SelectionsManager
+    ' Removed first, so a document initialized twice keeps one handler each.
+    RemoveHandler Document.BeforeDocumentSave, AddressOf Document_BeforeDocumentSave
+    RemoveHandler GraphicsCollection.OnCreate, AddressOf GraphicsCollection_OnCreate
+    RemoveHandler GraphicsCollection.OnDelete, AddressOf GraphicsCollection_OnDelete
+    AddHandler Document.BeforeDocumentSave, AddressOf Document_BeforeDocumentSave
+    AddHandler GraphicsCollection.OnCreate, AddressOf GraphicsCollection_OnCreate
+    AddHandler GraphicsCollection.OnDelete, AddressOf GraphicsCollection_OnDelete
+    RecordOriginalKeys()
+  End Sub
+
   'Handles the Esprit DocComEvent_Event.BeforeDocumentClose event for the active document by adding a handler to the Esprit manager; 
   'using BeforeDocumentClose avoids execution due to Document.Close and Application.Documents.CloseAll
   Private Shared Sub Document_BeforeDocumentSave()
@@ -186,7 +218,7 @@ Partial Public NotInheritable Class EspritAnnexManager
       Dim properties As EspritProperties.CustomProperties = CType(.CustomProperties, EspritProperties.CustomProperties)
       ' An existing OriginalKey is never overwritten, so the first key recorded is kept across
       ' later key changes.
-      If Not CustomPropertyUtilities.HasCustomString(properties, "OriginalKey", Nothing) Then
+      If Not CustomPropertyUtilities.HasCustomString(properties, "OriginalKey") Then
         CustomPropertyUtilities.AddCustomString(properties, "OriginalKey", .Key, True, False, Nothing, Nothing)
         'need to add the original key to the parameters since their keys are not maintaned in Esprit
         TechnologyParameterUtilities.AddIntegerCLCode(CType(.Technology, EspritTechnology.Technology), originalKeyCLCode, "OriginalKey").Value = CInt(.Key)
@@ -198,7 +230,7 @@ Partial Public NotInheritable Class EspritAnnexManager
     'this code is used to restore original keys that are lost in revision 2019 when baseGraphicObjects throw exceptions after initial establishment
     With graphicObject
       Dim properties As EspritProperties.CustomProperties = CType(.CustomProperties, EspritProperties.CustomProperties)
-      If Not CustomPropertyUtilities.HasCustomString(properties, "OriginalKey", Nothing) Then
+      If Not CustomPropertyUtilities.HasCustomString(properties, "OriginalKey") Then
         CustomPropertyUtilities.AddCustomString(properties, "OriginalKey", .Key, True, False, Nothing, Nothing)
       End If
     End With

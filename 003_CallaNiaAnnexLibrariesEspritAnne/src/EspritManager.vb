@@ -25,6 +25,25 @@ Partial Public Class EspritManager
   ''' Only the first call uses espritApplication. Later calls return the existing instance and
   ''' ignore the argument.
   ''' </summary>
+  Private Sub New(espritApplication As Esprit.Application)
+    ' Fills the application-wide objects once and attaches the application events handled below.
+    _Application = espritApplication
+    With espritApplication
+      _AddIn = .AddIn
+      _Configuration = .Configuration
+      _Menus = .Menus
+      _OutputWindow = .OutputWindow
+      _Windows = .Windows
+      _Tools = .Tools
+      _TechnologyUtility(0) = .TechnologyUtility
+      _ApplicationWindow = New CallaNia.AnnexLibraries.UtilityAnnex.FormUtilities.WindowWrapper(New IntPtr(.HWND))
+    End With
+    AddHandler espritApplication.AfterDocumentClose, AddressOf Application_AfterDocumentClose
+    AddHandler espritApplication.AfterDocumentOpen, AddressOf Application_AfterDocumentOpen
+    AddHandler espritApplication.AfterTemplateOpen, AddressOf Application_AfterTemplateOpen
+    AddHandler espritApplication.BeforeQuit, AddressOf Application_BeforeQuit
+  End Sub
+
   Public Shared Function GetEspritManager(espritApplication As Esprit.Application) As EspritManager
     If _EspritManager Is Nothing Then
       _EspritManager = New EspritManager(espritApplication)
@@ -225,6 +244,41 @@ Partial Public Class EspritManager
   End Sub
 
   Private Shared espritIsShuttingDown As Boolean
+
+  ''' <summary>
+  ''' Takes the application's document and what derives from it, resets the axes, hooks the
+  ''' document's BeforeDocumentClose and raises InitializeDocument.
+  ''' </summary>
+  ''' <param name="fileName">The document's file; empty when it was never saved.</param>
+  ''' <param name="isFileOperation">True when the document came from a file.</param>
+  Private Shared Sub RaiseInitializeDocument(fileName As String, isFileOperation As Boolean)
+    If _Document IsNot Nothing Then
+      RemoveHandler _Document.BeforeDocumentClose, AddressOf Document_BeforeDocumentClose
+    End If
+    _Document = _Application.Document
+    If _Document IsNot Nothing Then
+      _DocumentProperties = _Document.DocumentProperties
+      _DocumentCustomProperties = _Document.CustomProperties
+      _FeatureRecognition = _Document.FeatureRecognition
+      _GraphicsCollection = _Document.GraphicsCollection
+      _Group = _Document.Group
+      _PartOperations = _Document.PartOperations
+      _SolidSession = _Document.SolidSession
+      AddHandler _Document.BeforeDocumentClose, AddressOf Document_BeforeDocumentClose
+    End If
+    _Origin = Nothing
+    _XAxis = Nothing
+    _YAxis = Nothing
+    _ZAxis = Nothing
+    RaiseEvent InitializeDocument(fileName)
+  End Sub
+
+  Private Shared Sub Document_BeforeDocumentClose()
+    RaiseEvent BeforeDocumentClose()
+    ' The closing document is dropped, so Document asks the host for the next one.
+    RemoveHandler _Document.BeforeDocumentClose, AddressOf Document_BeforeDocumentClose
+    _Document = Nothing
+  End Sub
 
   ''' <summary>Manage the release of COM objects.</summary>
   ''' <remarks>

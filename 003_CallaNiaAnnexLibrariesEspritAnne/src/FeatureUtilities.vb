@@ -424,7 +424,7 @@ Public Class FeatureUtilities
         Throw New ArgumentOutOfRangeException("NewStartElementNumber", "Value cannot be greater than the featureChain.Count")
       End If
       If newStartElementNumber < 0 Then
-        newStartElementNumber = .Count - newStartElementNumber
+        newStartElementNumber = .Count + 1 + newStartElementNumber
       End If
       ChangeFeatureChainStart(featureChain, newStartElementNumber)
     End With
@@ -443,7 +443,7 @@ Public Class FeatureUtilities
       Split(featureChain, newStartPoint)
       For element As Integer = 1 To .Count
         ' The first element whose start point is the same point wins.
-        If DirectCast(.Item(element), Esprit.GraphicObject).GetStartPoint.IsSamePoint(newStartPoint) Then
+        If GeometryUtilities.GetStartPoint(DirectCast(.Item(element), Esprit.GraphicObject)).IsSamePoint(newStartPoint) Then
           Return ChangeFeatureChainStart(featureChain, element)
         End If
       Next
@@ -460,7 +460,7 @@ Public Class FeatureUtilities
         Throw New ArgumentOutOfRangeException("NewStartElementNumber", "Value cannot be greater than the featurePtop.Count")
       End If
       If newStartElementNumber < 0 Then
-        newStartElementNumber = .Count - newStartElementNumber
+        newStartElementNumber = .Count + 1 + newStartElementNumber
       End If
       ChangeFeaturePtopStart(featurePtop, newStartElementNumber)
     End With
@@ -556,7 +556,7 @@ Public Class FeatureUtilities
   Public Shared Function CreatePtop(startPoint As EspritGeometryBase.IComPoint) As Esprit.FeaturePtop
 
     Dim vPoint As Esprit.Point = ComConversionUtilities.ConvertToVirtualPoint(startPoint)
-    Return EspritManager.Document.FeaturePtops.Add(vPoint).CheckAttributes
+    Return AttributesUtilities.CheckAttributes(EspritManager.Document.FeaturePtops.Add(vPoint))
 
   End Function
 
@@ -880,16 +880,16 @@ Public Class FeatureUtilities
     returnElementIndex = 1
     ' Item(1) is read with no check, so the ptop must hold at least one point.
     Dim bestResult As EspritGeometryBase.IComPoint = DirectCast(theFeaturePtop.Item(1), EspritGeometryBase.IComPoint)
-    Dim bestDistance As Double = Geometry.ComGeometryUtilities.Distance2Points(referencePoint, bestResult)
+    Dim bestDistance As Double = ComGeometryUtilities.Distance2Points(referencePoint, bestResult)
     For i As Integer = 2 To theFeaturePtop.Count
       Dim currentPoint As EspritGeometryBase.IComPoint = DirectCast(theFeaturePtop.Item(i), EspritGeometryBase.IComPoint)
-      Dim currentDistance As Double = Geometry.ComGeometryUtilities.Distance2Points(currentPoint, referencePoint)
+      Dim currentDistance As Double = ComGeometryUtilities.Distance2Points(currentPoint, referencePoint)
       ' Strict less-than keeps the earliest point on ties.
       If currentDistance < bestDistance Then
         returnElementIndex = i
         ' A point within the system tolerance counts as lying on the reference and ends the
         ' search; returnElementIndex has already been set to it.
-        If MathAnnex.SystemToleranceProvider.WithinTolerance(currentDistance) Then
+        If EspritAnnex.SystemToleranceProvider.WithinTolerance(currentDistance) Then
           'return early
           Return currentPoint
         Else
@@ -961,16 +961,16 @@ Public Class FeatureUtilities
       ' Every further element must be an arc with the first arc's radius, centre and normal,
       ' each compared within the default system tolerance.
       If .Count > 1 Then
-        Dim firstCenter As EspritGeometry.ComPoint = Geometry.ComGeometryUtilities.CComPoint(firstArc.CenterPoint)
-        Dim firstNormal As EspritGeometry.ComVector = Geometry.ComGeometryUtilities.GetNormal(firstArc)
+        Dim firstCenter As EspritGeometry.ComPoint = ComGeometryUtilities.CComPoint(firstArc.CenterPoint)
+        Dim firstNormal As EspritGeometry.ComVector = ComGeometryUtilities.GetNormal(firstArc)
         For index As Integer = 2 To .Count
           Dim currentArc As EspritGeometry.ComArc = TryCast(.Item(index), EspritGeometry.ComArc)
           If currentArc Is Nothing Then Return False
-          If Not MathAnnex.SystemToleranceProvider.EqualWithinTolerance(firstArc.Radius, currentArc.Radius) Then Return False
-          Dim currentCenter As EspritGeometry.ComPoint = Geometry.ComGeometryUtilities.CComPoint(currentArc.CenterPoint)
-          If Not firstCenter.IsSameTolerance(currentCenter, MathAnnex.SystemToleranceProvider.DefaultSystemTolerance.Value) Then Return False
-          Dim currentNormal As EspritGeometryBase.IComVector = Geometry.ComGeometryUtilities.GetNormal(currentArc)
-          If Not firstNormal.IsSameTolerance(currentNormal, MathAnnex.SystemToleranceProvider.DefaultSystemTolerance.Value) Then Return False
+          If Not EspritAnnex.SystemToleranceProvider.EqualWithinTolerance(firstArc.Radius, currentArc.Radius) Then Return False
+          Dim currentCenter As EspritGeometry.ComPoint = ComGeometryUtilities.CComPoint(DirectCast(currentArc.CenterPoint, EspritGeometry.ComPoint))
+          If Not firstCenter.IsSameTolerance(currentCenter, EspritAnnex.SystemToleranceProvider.DefaultSystemTolerance.Value) Then Return False
+          Dim currentNormal As EspritGeometryBase.IComVector = ComGeometryUtilities.GetNormal(currentArc)
+          If Not firstNormal.IsSameTolerance(currentNormal, EspritAnnex.SystemToleranceProvider.DefaultSystemTolerance.Value) Then Return False
         Next
       End If
 
@@ -998,8 +998,8 @@ Public Class FeatureUtilities
         Dim bounded As EspritGeometryBase.ComGeoBounded = TryCast(.Item(returnIndex).ElementObject, EspritGeometryBase.ComGeoBounded)
         If bounded IsNot Nothing Then
           If bounded.IsPointOn(point, _
-                               MathAnnex.SystemToleranceProvider.DefaultSystemTolerance.Value, _
-                               MathAnnex.SystemToleranceProvider.DefaultSystemTolerance.Value) Then
+                               EspritAnnex.SystemToleranceProvider.DefaultSystemTolerance.Value, _
+                               EspritAnnex.SystemToleranceProvider.DefaultSystemTolerance.Value) Then
             Return True
           End If
         End If
@@ -1518,14 +1518,14 @@ Public Class FeatureUtilities
       Dim result As Esprit.FeatureChain
       Dim firstElement As Esprit.IGraphicObject = .Item(startIndex)
       If startIndex < endIndex Then
-        result = fchns.Add(firstElement.GetStartPoint)
+        result = fchns.Add(GeometryUtilities.GetStartPoint(firstElement))
         For theIndex = startIndex To endIndex
           result.Add(.Item(theIndex))
         Next
       ' When startIndex >= endIndex on a closed chain the range wraps past the end. Example: six
       ' elements, start 5, end 2 gives 5, 6, 1, 2. Equal indices also take this branch.
       ElseIf .IsClosed Then
-        result = fchns.Add(firstElement.GetStartPoint)
+        result = fchns.Add(GeometryUtilities.GetStartPoint(firstElement))
         For theIndex = startIndex To .Count
           result.Add(.Item(theIndex))
         Next
@@ -1536,7 +1536,7 @@ Public Class FeatureUtilities
       Else
         ' On an open chain the range endIndex..startIndex is copied and then reversed, so the
         ' result runs from startIndex back toward endIndex.
-        result = fchns.Add(firstElement.GetStartPoint)
+        result = fchns.Add(GeometryUtilities.GetStartPoint(firstElement))
         For theIndex = endIndex To startIndex
           result.Add(.Item(theIndex))
         Next
@@ -1856,7 +1856,7 @@ Public Class FeatureUtilities
             returnElementObject = DirectCast(.ElementObject, EspritGeometryBase.ComGeoBase)
             Dim returnBoundedElementObject As EspritGeometryBase.ComGeoBounded = TryCast(returnElementObject, EspritGeometryBase.ComGeoBounded)
             If returnBoundedElementObject IsNot Nothing Then
-              If Geometry.ComGeometryUtilities.TryGetLengthAlong(returnBoundedElementObject, _
+              If ComGeometryUtilities.TryGetLengthAlong(returnBoundedElementObject, _
                                                                  pointOn, _
                                                                  returnLengthAlongElement) Then
                 Return True
@@ -1962,7 +1962,7 @@ Public Class FeatureUtilities
       ' An element joins the current feature only if it starts where that feature ends, within
       ' the default tolerance; otherwise a new ruled feature is started. The input order is kept
       ' and nothing is sorted. Example: A 0->1, B 1->2, C 5->6 gives [A, B] and [C].
-      If nextStart.IsSameTolerance(elementStart, MathAnnex.SystemToleranceProvider.DefaultSystemTolerance.Value) Then
+      If nextStart.IsSameTolerance(elementStart, EspritAnnex.SystemToleranceProvider.DefaultSystemTolerance.Value) Then
         nextComFeature.Add(GetComFeatureElement(element))
       Else
         nextComFeature = GetComFeature(element)
@@ -1985,7 +1985,7 @@ Public Class FeatureUtilities
     If TryGetComFeatureElement(feature, index, resultElement) Then
       ' The IFeature overloads return 0, or False, for an index outside 1..Count. The key string
       ' must stay identical in the getter and the setter.
-      Return CType(resultElement.CustomProperties, EspritProperties.CustomProperties).GetCustomDoubleValue("DraftConicFeature_LandOffsetEnd").Value
+      Return CustomPropertyUtilities.GetCustomDoubleValue(CType(resultElement.CustomProperties, EspritProperties.CustomProperties), "DraftConicFeature_LandOffsetEnd").Value
     Else
       Return 0
     End If
@@ -1996,7 +1996,7 @@ Public Class FeatureUtilities
                                           index As Integer) As Double
 
     ' This overload does no range check; an invalid index fails inside Item.
-    Return CType(feature.Item(index).CustomProperties, EspritProperties.CustomProperties).GetCustomDoubleValue("DraftConicFeature_LandOffsetEnd").Value
+    Return CustomPropertyUtilities.GetCustomDoubleValue(CType(feature.Item(index).CustomProperties, EspritProperties.CustomProperties), "DraftConicFeature_LandOffsetEnd").Value
 
   End Function
 
@@ -2006,7 +2006,7 @@ Public Class FeatureUtilities
 
     Dim resultElement As EspritFeatures.ComFeatureElement = Nothing
     If TryGetComFeatureElement(feature, index, resultElement) Then
-      Return CType(resultElement.CustomProperties, EspritProperties.CustomProperties).TrySetCustomDoubleValue("DraftConicFeature_LandOffsetEnd", newValue)
+      Return CustomPropertyUtilities.TrySetCustomDoubleValue(CType(resultElement.CustomProperties, EspritProperties.CustomProperties), "DraftConicFeature_LandOffsetEnd", newValue)
     Else
       Return False
     End If
@@ -2022,7 +2022,7 @@ Public Class FeatureUtilities
 
     Dim resultElement As EspritFeatures.ComFeatureElement = Nothing
     If TryGetComFeatureElement(feature, index, resultElement) Then
-      Return CType(resultElement.CustomProperties, EspritProperties.CustomProperties).GetCustomDoubleValue("DraftConicFeature_LandOffsetStart").Value
+      Return CustomPropertyUtilities.GetCustomDoubleValue(CType(resultElement.CustomProperties, EspritProperties.CustomProperties), "DraftConicFeature_LandOffsetStart").Value
     Else
       Return 0
     End If
@@ -2032,7 +2032,7 @@ Public Class FeatureUtilities
   Public Shared Function GetLandOffsetStart(feature As EspritFeatures.IComFeature, _
                                           index As Integer) As Double
 
-    Return CType(feature.Item(index).CustomProperties, EspritProperties.CustomProperties).GetCustomDoubleValue("DraftConicFeature_LandOffsetStart").Value
+    Return CustomPropertyUtilities.GetCustomDoubleValue(CType(feature.Item(index).CustomProperties, EspritProperties.CustomProperties), "DraftConicFeature_LandOffsetStart").Value
 
   End Function
 
@@ -2042,7 +2042,7 @@ Public Class FeatureUtilities
 
     Dim resultElement As EspritFeatures.ComFeatureElement = Nothing
     If TryGetComFeatureElement(feature, index, resultElement) Then
-      Return CType(resultElement.CustomProperties, EspritProperties.CustomProperties).TrySetCustomDoubleValue("DraftConicFeature_LandOffsetStart", newValue)
+      Return CustomPropertyUtilities.TrySetCustomDoubleValue(CType(resultElement.CustomProperties, EspritProperties.CustomProperties), "DraftConicFeature_LandOffsetStart", newValue)
     Else
       Return False
     End If
@@ -2061,7 +2061,7 @@ Public Class FeatureUtilities
     If TryGetComFeatureElement(feature, index, resultElement) Then
       ' Out-of-range indices give False, the same value as a cleared flag, so False alone does
       ' not prove the element exists.
-      Return CType(resultElement.CustomProperties, EspritProperties.CustomProperties).GetCustomBooleanValue("Feature_OpenEdge").Value
+      Return CustomPropertyUtilities.GetCustomBooleanValue(CType(resultElement.CustomProperties, EspritProperties.CustomProperties), "Feature_OpenEdge").Value
     Else
       Return False
     End If
@@ -2071,7 +2071,7 @@ Public Class FeatureUtilities
   Public Shared Function GetOpenEdge(feature As EspritFeatures.IComFeature, _
                                        index As Integer) As Boolean
 
-    Return CType(feature.Item(index).CustomProperties, EspritProperties.CustomProperties).GetCustomBooleanValue("Feature_OpenEdge").Value
+    Return CustomPropertyUtilities.GetCustomBooleanValue(CType(feature.Item(index).CustomProperties, EspritProperties.CustomProperties), "Feature_OpenEdge").Value
 
   End Function
 
@@ -2081,7 +2081,7 @@ Public Class FeatureUtilities
 
     Dim resultElement As EspritFeatures.ComFeatureElement = Nothing
     If TryGetComFeatureElement(feature, index, resultElement) Then
-      Return CType(resultElement.CustomProperties, EspritProperties.CustomProperties).TrySetCustomBooleanValue("Feature_OpenEdge", newValue)
+      Return CustomPropertyUtilities.TrySetCustomBooleanValue(CType(resultElement.CustomProperties, EspritProperties.CustomProperties), "Feature_OpenEdge", newValue)
     Else
       Return False
     End If
@@ -2094,7 +2094,7 @@ Public Class FeatureUtilities
     Dim resultElement As EspritFeatures.ComFeatureElement = Nothing
     If TryGetComFeatureElement(feature, index, resultElement) Then
       ' False means either the element was not found or the toggle did not succeed.
-      Return CType(resultElement.CustomProperties, EspritProperties.CustomProperties).TryToggleCustomBooleanValue("Feature_OpenEdge")
+      Return CustomPropertyUtilities.TryToggleCustomBooleanValue(CType(resultElement.CustomProperties, EspritProperties.CustomProperties), "Feature_OpenEdge")
     Else
       Return False
     End If
@@ -2111,7 +2111,7 @@ Public Class FeatureUtilities
     Dim resultElement As EspritFeatures.ComFeatureElement = Nothing
     If TryGetComFeatureElement(feature, index, resultElement) Then
       ' Out-of-range indices give 0, which cannot be told apart from a stored 0.
-      Return CType(resultElement.CustomProperties, EspritProperties.CustomProperties).GetCustomInt32Value("DraftConicFeature_RadiusStyle").Value
+      Return CustomPropertyUtilities.GetCustomInt32Value(CType(resultElement.CustomProperties, EspritProperties.CustomProperties), "DraftConicFeature_RadiusStyle").Value
     Else
       Return 0
     End If
@@ -2121,7 +2121,7 @@ Public Class FeatureUtilities
   Public Shared Function GetRadiusStyle(feature As EspritFeatures.IComFeature, _
                                             index As Integer) As Integer
 
-    Return CType(feature.Item(index).CustomProperties, EspritProperties.CustomProperties).GetCustomInt32Value("DraftConicFeature_RadiusStyle").Value
+    Return CustomPropertyUtilities.GetCustomInt32Value(CType(feature.Item(index).CustomProperties, EspritProperties.CustomProperties), "DraftConicFeature_RadiusStyle").Value
 
   End Function
 
@@ -2131,7 +2131,7 @@ Public Class FeatureUtilities
 
     Dim resultElement As EspritFeatures.ComFeatureElement = Nothing
     If TryGetComFeatureElement(feature, index, resultElement) Then
-      Return CType(resultElement.CustomProperties, EspritProperties.CustomProperties).TrySetCustomInt32Value("DraftConicFeature_RadiusStyle", newValue)
+      Return CustomPropertyUtilities.TrySetCustomInt32Value(CType(resultElement.CustomProperties, EspritProperties.CustomProperties), "DraftConicFeature_RadiusStyle", newValue)
     Else
       Return False
     End If
@@ -2147,7 +2147,7 @@ Public Class FeatureUtilities
 
     Dim resultElement As EspritFeatures.ComFeatureElement = Nothing
     If TryGetComFeatureElement(feature, index, resultElement) Then
-      Return CType(resultElement.CustomProperties, EspritProperties.CustomProperties).GetCustomDoubleValue("DraftConicFeature_TaperAngleStart").Value
+      Return CustomPropertyUtilities.GetCustomDoubleValue(CType(resultElement.CustomProperties, EspritProperties.CustomProperties), "DraftConicFeature_TaperAngleStart").Value
     Else
       Return 0
     End If
@@ -2157,7 +2157,7 @@ Public Class FeatureUtilities
   Public Shared Function GetTaperAngleStart(feature As EspritFeatures.IComFeature, _
                                             index As Integer) As Double
 
-    Return CType(feature.Item(index).CustomProperties, EspritProperties.CustomProperties).GetCustomDoubleValue("DraftConicFeature_TaperAngleStart").Value
+    Return CustomPropertyUtilities.GetCustomDoubleValue(CType(feature.Item(index).CustomProperties, EspritProperties.CustomProperties), "DraftConicFeature_TaperAngleStart").Value
 
   End Function
 
@@ -2167,7 +2167,7 @@ Public Class FeatureUtilities
 
     Dim resultElement As EspritFeatures.ComFeatureElement = Nothing
     If TryGetComFeatureElement(feature, index, resultElement) Then
-      Return CType(resultElement.CustomProperties, EspritProperties.CustomProperties).TrySetCustomDoubleValue("DraftConicFeature_TaperAngleStart", newValue)
+      Return CustomPropertyUtilities.TrySetCustomDoubleValue(CType(resultElement.CustomProperties, EspritProperties.CustomProperties), "DraftConicFeature_TaperAngleStart", newValue)
     Else
       Return False
     End If
@@ -2183,7 +2183,7 @@ Public Class FeatureUtilities
 
     Dim resultElement As EspritFeatures.ComFeatureElement = Nothing
     If TryGetComFeatureElement(feature, index, resultElement) Then
-      Return CType(resultElement.CustomProperties, EspritProperties.CustomProperties).GetCustomDoubleValue("DraftConicFeature_TaperAngleEnd").Value
+      Return CustomPropertyUtilities.GetCustomDoubleValue(CType(resultElement.CustomProperties, EspritProperties.CustomProperties), "DraftConicFeature_TaperAngleEnd").Value
     Else
       Return 0
     End If
@@ -2193,7 +2193,7 @@ Public Class FeatureUtilities
   Public Shared Function GetTaperAngleEnd(feature As EspritFeatures.IComFeature, _
                                             index As Integer) As Double
 
-    Return CType(feature.Item(index).CustomProperties, EspritProperties.CustomProperties).GetCustomDoubleValue("DraftConicFeature_TaperAngleEnd").Value
+    Return CustomPropertyUtilities.GetCustomDoubleValue(CType(feature.Item(index).CustomProperties, EspritProperties.CustomProperties), "DraftConicFeature_TaperAngleEnd").Value
 
   End Function
 
@@ -2203,7 +2203,7 @@ Public Class FeatureUtilities
 
     Dim resultElement As EspritFeatures.ComFeatureElement = Nothing
     If TryGetComFeatureElement(feature, index, resultElement) Then
-      Return CType(resultElement.CustomProperties, EspritProperties.CustomProperties).TrySetCustomDoubleValue("DraftConicFeature_TaperAngleEnd", newValue)
+      Return CustomPropertyUtilities.TrySetCustomDoubleValue(CType(resultElement.CustomProperties, EspritProperties.CustomProperties), "DraftConicFeature_TaperAngleEnd", newValue)
     Else
       Return False
     End If

@@ -1,7 +1,6 @@
 Imports CallaNia.AnnexLibraries.UtilityAnnex
 Imports EspritConstants
 Imports EspritGeometry
-Imports ESPRIT = Esprit
 Imports EspritProperties
 Imports EspritSolids
 

@@ -1,5 +1,4 @@
 Imports EspritConstants
-Imports ESPRIT = Esprit
 Imports EspritGeometry
 Imports EspritGeometryBase
 

@@ -497,8 +497,8 @@ Public Class GeometryUtilities
     Public Shared Function HasIntersection(line1 As Esprit.Line, line2 As Esprit.Line, ByRef returnIntersectionPoint As Esprit.Point) As Boolean
 
         Dim lines(1) As EspritGeometry.ComLine
-        lines(0) = DirectCast(line1, EspritGeometry.ComLine) ' direct cast for performance
-        lines(1) = DirectCast(line2, EspritGeometry.ComLine)
+        lines(0) = DirectCast(CObj(line1), EspritGeometry.ComLine) ' direct cast for performance
+        lines(1) = DirectCast(CObj(line2), EspritGeometry.ComLine)
 
         ' check for intersection
         Dim intersections = GeoUtility.Intersect(lines(0), lines(1)).Cast(Of EspritGeometry.ComPoint).ToArray()

@@ -1,7 +1,5 @@
-Imports ESPRIT = Esprit
 Imports PROPERTIES = EspritProperties
 Imports TECH = EspritTechnology
-Imports CONSTANTS = EspritConstants
 Imports GEO = EspritGeometry
 Imports GEB = EspritGeometryBase
 Imports MathAnnex.Geometry
@@ -186,7 +184,7 @@ Public Class GraphicObjectUtilities
 
     ' Change a GraphicObject's LineType
     Public Shared Sub ChangeLineType(
-                    ByVal newLineType As CONSTANTS.espLineType,
+                    ByVal newLineType As EspritConstants.espLineType,
                     ByVal ParamArray GraphicObjects() As ESPRIT.GraphicObject
                     )
         For Each graphicObject As ESPRIT.GraphicObject In GraphicObjects
@@ -196,7 +194,7 @@ Public Class GraphicObjectUtilities
 
     ' Change a GraphicObject's LineWeight
     Public Shared Sub ChangeLineWeight(
-                    ByVal newLineWeight As CONSTANTS.espLineWeight,
+                    ByVal newLineWeight As EspritConstants.espLineWeight,
                     ByVal ParamArray GraphicObjects() As ESPRIT.GraphicObject
                     )
         For Each graphicObject As ESPRIT.GraphicObject In GraphicObjects
@@ -214,7 +212,7 @@ Public Class GraphicObjectUtilities
                     ) As T
         ' The implicit conversion to ComGeoBase throws when the object is not a ComGeoBase.
         ' GraphicsCollection.Add then places the copy in the same Document as the source.
-        Dim comGraphicObject As GEB.ComGeoBase = graphicObject
+        Dim comGraphicObject As GEB.ComGeoBase = CObj(graphicObject)
         Dim newObject As ESPRIT.IGraphicObject =
             graphicObject.Document.GraphicsCollection.Add(comGraphicObject)
         ' Attributes are copied only after Add has returned the new object, because they need a
@@ -230,7 +228,7 @@ Public Class GraphicObjectUtilities
                     ByVal graphicObject As T,
                     ByVal includeLayerAttribute As Boolean
                     ) As T
-        Dim comGraphicObject As GEB.ComGeoBase = graphicObject
+        Dim comGraphicObject As GEB.ComGeoBase = CObj(graphicObject)
         Dim newObject As ESPRIT.IGraphicObject =
             graphicObject.Document.GraphicsCollection.Add(comGraphicObject)
         AttributesUtilitiesBase.CopyAttributes(
@@ -493,7 +491,7 @@ Public Class GraphicObjectUtilities
     ' ESPRIT.espGraphicObjectType; otherwise, returns Nothing
     Private Shared Function IsGraphicObjectOfType(Of T As ESPRIT.IGraphicObject)(
                     ByVal graphicObject As ESPRIT.IGraphicObject,
-                    ByVal matchingType As CONSTANTS.espGraphicObjectType,
+                    ByVal matchingType As EspritConstants.espGraphicObjectType,
                     ByRef returnObject As T
                     ) As Boolean
         ' Matching uses the GraphicObjectType code, not the run-time class. A Nothing argument
@@ -525,7 +523,7 @@ Public Class GraphicObjectUtilities
                     Optional ByRef returnArc As ESPRIT.Arc = Nothing
                     ) As Boolean
         Return IsGraphicObjectOfType(
-                graphicObject, CONSTANTS.espGraphicObjectType.espArc, returnArc)
+                graphicObject, EspritConstants.espGraphicObjectType.espArc, returnArc)
     End Function
 
 #End Region
@@ -537,7 +535,7 @@ Public Class GraphicObjectUtilities
                     Optional ByRef returnCircle As ESPRIT.Circle = Nothing
                     ) As Boolean
         Return IsGraphicObjectOfType(
-                graphicObject, CONSTANTS.espGraphicObjectType.espCircle, returnCircle)
+                graphicObject, EspritConstants.espGraphicObjectType.espCircle, returnCircle)
     End Function
 
 #End Region
@@ -549,7 +547,7 @@ Public Class GraphicObjectUtilities
                     Optional ByRef returnCurve As ESPRIT.Curve = Nothing
                     ) As Boolean
         Return IsGraphicObjectOfType(
-                graphicObject, CONSTANTS.espGraphicObjectType.espCurve, returnCurve)
+                graphicObject, EspritConstants.espGraphicObjectType.espCurve, returnCurve)
     End Function
 
 #End Region
@@ -561,7 +559,7 @@ Public Class GraphicObjectUtilities
                     Optional ByRef returnDimension As ESPRIT.Dimension = Nothing
                     ) As Boolean
         Return IsGraphicObjectOfType(
-                graphicObject, CONSTANTS.espGraphicObjectType.espDimension, returnDimension)
+                graphicObject, EspritConstants.espGraphicObjectType.espDimension, returnDimension)
     End Function
 
 #End Region
@@ -573,7 +571,7 @@ Public Class GraphicObjectUtilities
                     Optional ByRef returnDraftConicFeature As ESPRIT.DraftConicFeature = Nothing
                     ) As Boolean
         Return IsGraphicObjectOfType(
-                graphicObject, CONSTANTS.espGraphicObjectType.espDraftConicFeature, returnDraftConicFeature)
+                graphicObject, EspritConstants.espGraphicObjectType.espDraftConicFeature, returnDraftConicFeature)
     End Function
 
 #End Region
@@ -585,7 +583,7 @@ Public Class GraphicObjectUtilities
                     Optional ByRef returnFeatureChain As ESPRIT.FeatureChain = Nothing
                     ) As Boolean
         Return IsGraphicObjectOfType(
-                graphicObject, CONSTANTS.espGraphicObjectType.espFeatureChain, returnFeatureChain)
+                graphicObject, EspritConstants.espGraphicObjectType.espFeatureChain, returnFeatureChain)
     End Function
 
 #End Region
@@ -597,7 +595,7 @@ Public Class GraphicObjectUtilities
                     Optional ByRef returnFeaturePtop As ESPRIT.FeaturePtop = Nothing
                     ) As Boolean
         Return IsGraphicObjectOfType(
-                graphicObject, CONSTANTS.espGraphicObjectType.espFeaturePtop, returnFeaturePtop)
+                graphicObject, EspritConstants.espGraphicObjectType.espFeaturePtop, returnFeaturePtop)
     End Function
 
 #End Region
@@ -609,7 +607,7 @@ Public Class GraphicObjectUtilities
                     Optional ByRef returnFeatureSet As ESPRIT.FeatureSet = Nothing
                     ) As Boolean
         Return IsGraphicObjectOfType(
-                graphicObject, CONSTANTS.espGraphicObjectType.espFeatureSet, returnFeatureSet)
+                graphicObject, EspritConstants.espGraphicObjectType.espFeatureSet, returnFeatureSet)
     End Function
 
 #End Region
@@ -621,7 +619,7 @@ Public Class GraphicObjectUtilities
                     Optional ByRef returnFreeFormFeature As ESPRIT.FreeFormFeature = Nothing
                     ) As Boolean
         Return IsGraphicObjectOfType(
-                graphicObject, CONSTANTS.espGraphicObjectType.espFreeFormFeature, returnFreeFormFeature)
+                graphicObject, EspritConstants.espGraphicObjectType.espFreeFormFeature, returnFreeFormFeature)
     End Function
 
 #End Region
@@ -633,7 +631,7 @@ Public Class GraphicObjectUtilities
                     Optional ByRef returnHatch As ESPRIT.Hatch = Nothing
                     ) As Boolean
         Return IsGraphicObjectOfType(
-                graphicObject, CONSTANTS.espGraphicObjectType.espHatch, returnHatch)
+                graphicObject, EspritConstants.espGraphicObjectType.espHatch, returnHatch)
     End Function
 
 #End Region
@@ -645,7 +643,7 @@ Public Class GraphicObjectUtilities
                     Optional ByRef returnLeader As ESPRIT.Leader = Nothing
                     ) As Boolean
         Return IsGraphicObjectOfType(
-                graphicObject, CONSTANTS.espGraphicObjectType.espLeader, returnLeader)
+                graphicObject, EspritConstants.espGraphicObjectType.espLeader, returnLeader)
     End Function
 
 #End Region
@@ -657,7 +655,7 @@ Public Class GraphicObjectUtilities
                     Optional ByRef returnLine As ESPRIT.Line = Nothing
                     ) As Boolean
         Return IsGraphicObjectOfType(
-                graphicObject, CONSTANTS.espGraphicObjectType.espLine, returnLine)
+                graphicObject, EspritConstants.espGraphicObjectType.espLine, returnLine)
     End Function
 
 #End Region
@@ -669,7 +667,7 @@ Public Class GraphicObjectUtilities
                     Optional ByRef returnNotes As ESPRIT.Notes = Nothing
                     ) As Boolean
         Return IsGraphicObjectOfType(
-                graphicObject, CONSTANTS.espGraphicObjectType.espNotes, returnNotes)
+                graphicObject, EspritConstants.espGraphicObjectType.espNotes, returnNotes)
     End Function
 
 #End Region
@@ -686,7 +684,7 @@ Public Class GraphicObjectUtilities
                     Optional ByRef returnOperation As ESPRIT.PartOperation = Nothing
                     ) As Boolean
         Return IsGraphicObjectOfType(
-                graphicObject, CONSTANTS.espGraphicObjectType.espOperation, returnOperation)
+                graphicObject, EspritConstants.espGraphicObjectType.espOperation, returnOperation)
     End Function
 
 #End Region
@@ -698,7 +696,7 @@ Public Class GraphicObjectUtilities
                     Optional ByRef returnPoint As ESPRIT.Point = Nothing
                     ) As Boolean
         Return IsGraphicObjectOfType(
-                graphicObject, CONSTANTS.espGraphicObjectType.espPoint, returnPoint)
+                graphicObject, EspritConstants.espGraphicObjectType.espPoint, returnPoint)
     End Function
 
 #End Region
@@ -710,7 +708,7 @@ Public Class GraphicObjectUtilities
                     Optional ByRef returnRuledFeature As ESPRIT.RuledFeature = Nothing
                     ) As Boolean
         Return IsGraphicObjectOfType(
-                graphicObject, CONSTANTS.espGraphicObjectType.espRuledFeature, returnRuledFeature)
+                graphicObject, EspritConstants.espGraphicObjectType.espRuledFeature, returnRuledFeature)
     End Function
 
 #End Region
@@ -722,7 +720,7 @@ Public Class GraphicObjectUtilities
                     Optional ByRef returnSegment As ESPRIT.Segment = Nothing
                     ) As Boolean
         Return IsGraphicObjectOfType(
-                graphicObject, CONSTANTS.espGraphicObjectType.espSegment, returnSegment)
+                graphicObject, EspritConstants.espGraphicObjectType.espSegment, returnSegment)
     End Function
 
 #End Region
@@ -734,7 +732,7 @@ Public Class GraphicObjectUtilities
                     Optional ByRef returnSolid As ESPRIT.Solid = Nothing
                     ) As Boolean
         Return IsGraphicObjectOfType(
-                graphicObject, CONSTANTS.espGraphicObjectType.espSolid, returnSolid)
+                graphicObject, EspritConstants.espGraphicObjectType.espSolid, returnSolid)
     End Function
 
 #End Region
@@ -746,7 +744,7 @@ Public Class GraphicObjectUtilities
                     Optional ByRef returnSTL_Model As ESPRIT.STL_Model = Nothing
                     ) As Boolean
         Return IsGraphicObjectOfType(
-                graphicObject, CONSTANTS.espGraphicObjectType.espSTL_Model, returnSTL_Model)
+                graphicObject, EspritConstants.espGraphicObjectType.espSTL_Model, returnSTL_Model)
     End Function
 
 #End Region
@@ -758,7 +756,7 @@ Public Class GraphicObjectUtilities
                     Optional ByRef returnWorkCoordinate As ESPRIT.WorkCoordinate = Nothing
                     ) As Boolean
         Return IsGraphicObjectOfType(
-                graphicObject, CONSTANTS.espGraphicObjectType.espWorkCoordinate, returnWorkCoordinate)
+                graphicObject, EspritConstants.espGraphicObjectType.espWorkCoordinate, returnWorkCoordinate)
     End Function
 
 #End Region
@@ -927,7 +925,7 @@ Public Class GraphicObjectUtilities
         ' because no dedicated surface class is cast to here.
         returnSurface = TryCast(testObject, ESPRIT.GraphicObject)
         If Not (returnSurface Is Nothing) AndAlso
-           returnSurface.GraphicObjectType = CONSTANTS.espGraphicObjectType.espSurface Then
+           returnSurface.GraphicObjectType = EspritConstants.espGraphicObjectType.espSurface Then
             Return True
         Else
             ' Cleared so that the caller never receives a GraphicObject of another type through
@@ -945,7 +943,7 @@ Public Class GraphicObjectUtilities
         ' Same pattern as IsSurface, using the SurfaceCurve type code.
         returnSurfaceCurve = TryCast(testObject, ESPRIT.GraphicObject)
         If Not (returnSurfaceCurve Is Nothing) AndAlso
-           returnSurfaceCurve.GraphicObjectType = CONSTANTS.espGraphicObjectType.espSurfaceCurve Then
+           returnSurfaceCurve.GraphicObjectType = EspritConstants.espGraphicObjectType.espSurfaceCurve Then
             Return True
         Else
             returnSurfaceCurve = Nothing
@@ -979,7 +977,7 @@ Public Class GraphicObjectUtilities
             ' The property is added only when absent, so the first recorded key is kept. Calling
             ' this again later does not overwrite it. The name "OriginalKey" must match the one
             ' TryFindOriginal reads.
-            If Not CustomPropertyUtilities.HasCustomString(customProperties, "OriginalKey", Nothing) Then
+            If Not CustomPropertyUtilities.HasCustomString(customProperties, "OriginalKey") Then
                 ' The value stored is the object's own Key. An object recorded this way therefore
                 ' later matches itself in TryFindOriginal.
                 CustomPropertyUtilities.AddCustomString(
@@ -1056,10 +1054,10 @@ Public Class GraphicObjectUtilities
             ' This list does not match TryReverse. TurningProfile is listed here but not handled
             ' there, and FeatureChain is handled there but not listed here. Reversible returning
             ' True therefore does not guarantee that TryReverse reverses the object.
-            Case CONSTANTS.espGraphicObjectType.espSegment,
-                 CONSTANTS.espGraphicObjectType.espFeaturePtop,
-                 CONSTANTS.espGraphicObjectType.espCurve,
-                 CONSTANTS.espGraphicObjectType.espTurningProfile
+            Case EspritConstants.espGraphicObjectType.espSegment,
+                 EspritConstants.espGraphicObjectType.espFeaturePtop,
+                 EspritConstants.espGraphicObjectType.espCurve,
+                 EspritConstants.espGraphicObjectType.espTurningProfile
                 Return True
             Case Else
                 ' Noop
@@ -1074,19 +1072,19 @@ Public Class GraphicObjectUtilities
         ' Each type is cast to its own class before Reverse is called, because the reversal is
         ' invoked per class rather than through IGraphicObject.
         Select Case graphicObject.GraphicObjectType
-            Case CONSTANTS.espGraphicObjectType.espFeatureChain
+            Case EspritConstants.espGraphicObjectType.espFeatureChain
                 CFeatureChain(graphicObject).Reverse()
                 Return True
 
-            Case CONSTANTS.espGraphicObjectType.espFeaturePtop
+            Case EspritConstants.espGraphicObjectType.espFeaturePtop
                 CFeaturePtop(graphicObject).Reverse()
                 Return True
 
-            Case CONSTANTS.espGraphicObjectType.espCurve
+            Case EspritConstants.espGraphicObjectType.espCurve
                 CCurve(graphicObject).Reverse()
                 Return True
 
-            Case CONSTANTS.espGraphicObjectType.espSegment
+            Case EspritConstants.espGraphicObjectType.espSegment
                 CSegment(graphicObject).Reverse()
                 Return True
         End Select

@@ -55,7 +55,7 @@ Public Class GraphicsCollectionUtilities
         ' The transaction is closed before the cast below, so converting the result is not part of
         ' the undo step.
         EspritManager.Document.CloseUndoTransaction(True)
-        Return geometry.Cast(Of Esprit.GraphicObject).ToArray.CheckAttributes
+        Return AttributesUtilities.CheckAttributes(geometry.Cast(Of Esprit.GraphicObject).ToArray)
     End Function
 
     ''' <summary>

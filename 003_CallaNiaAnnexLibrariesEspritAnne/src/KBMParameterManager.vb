@@ -12,6 +12,42 @@ Partial Public Class KBMParameterManager
     Public Event ToolParametersAdded(tool As EspritTechnology.Technology, withExpressions As Boolean)
 
     ''' <summary>
+    ''' Listens to the document's new objects, its technology edits and its new tools, and adds the
+    ''' registered parameters to each technology they bring. Nothing is registered at first: add
+    ''' entries with AddProcessParameterData and AddToolParameterData.
+    ''' </summary>
+    Public Sub New(document As Esprit.Document)
+        Me.document = document
+        _ProcessAddedParameters = New List(Of AddedParameterData)
+        _ToolAddedParameters = New List(Of AddedParameterData)
+
+        graphicsCollection = document.GraphicsCollection
+        technologyUtility = document.TechnologyUtility
+        tools = document.Tools
+        AddHandler graphicsCollection.OnCreate, AddressOf graphicsCollection_OnCreate
+        AddHandler technologyUtility.OnEdit, AddressOf technologyUtility_OnEdit
+        AddHandler tools.OnCreate, AddressOf tools_OnCreate
+    End Sub
+
+    ''' <summary>
+    ''' The entries that process technologies get, in the order registered.
+    ''' </summary>
+    Public ReadOnly Property ProcessAddedParameters As List(Of AddedParameterData)
+        Get
+            Return _ProcessAddedParameters
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' The entries that tool technologies get, in the order registered.
+    ''' </summary>
+    Public ReadOnly Property ToolAddedParameters As List(Of AddedParameterData)
+        Get
+            Return _ToolAddedParameters
+        End Get
+    End Property
+
+    ''' <summary>
     ''' Only part operations among the created graphics get process parameters; any other created
     ''' object is skipped. The event is raised only for operations that actually received at least
     ''' one parameter.
@@ -181,10 +217,11 @@ Partial Public Class KBMParameterManager
                                      ByRef withExpressions As Boolean) As Boolean
         Dim match As Boolean
         Dim parameterHasExpression As Boolean
+        Dim isTool As Boolean = technologyUtility.IsTool(technology.TechnologyType)
         For Each row As DataRow In dataTable.Rows
             If Guid.Parse(row(guidColumnName).ToString).Equals(guidToMatch) Then
                 Dim clCode As Integer = row("_CLFileCode")
-                If TryAddParameter(ToolAddedParameters, technology, clCode, row("_Value"), parameterHasExpression) Then
+                If TryAddParameter(If(isTool, ToolAddedParameters, ProcessAddedParameters), technology, clCode, row("_Value"), parameterHasExpression, isTool) Then
                     match = True
                     If parameterHasExpression Then
                         withExpressions = True

@@ -409,14 +409,14 @@ Public Class SelectionsManager
         ' Order is kept only through the rebuilt dictionary's insertion order.
         _SavedSelections = SavedSelections.OrderBy(Function(ByVal entry As KeyValuePair(Of String, String))
                                                        Return entry.Key
-                                                   End Function).ToDictionary
+                                                   End Function).ToDictionary(Function(entry) entry.Key, Function(entry) entry.Value)
         RaiseEvent SelectionsChanged()
     End Sub
 
     Public Shared Sub SortDescending()
         _SavedSelections = SavedSelections.OrderByDescending(Function(ByVal entry As KeyValuePair(Of String, String))
                                                                  Return entry.Key
-                                                             End Function).ToDictionary
+                                                             End Function).ToDictionary(Function(entry) entry.Key, Function(entry) entry.Value)
         RaiseEvent SelectionsChanged()
     End Sub
 
@@ -440,7 +440,7 @@ Public Class SelectionsManager
                              )
                     )
 
-        _SavedSelections = combined.ToDictionary
+        _SavedSelections = combined.ToDictionary(Function(entry) entry.Key, Function(entry) entry.Value)
         RaiseEvent SelectionsChanged()
     End Sub
 #End Region

@@ -1,6 +1,4 @@
 Imports CallaNia.AnnexLibraries.MathAnnex
-Imports Esprit = ESPRIT
-Imports EspritSimulation = EspritSimulation
 Imports System.Runtime.InteropServices
 
 ''' <summary>

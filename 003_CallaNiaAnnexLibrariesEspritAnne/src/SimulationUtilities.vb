@@ -1,6 +1,4 @@
 Imports CallaNia.AnnexLibraries.MathAnnex
-Imports Esprit = ESPRIT
-Imports EspritSimulation = EspritSimulation
 
 Public class SimulationUtilities
     ''' <summary>

@@ -49,7 +49,7 @@ Public Class SolidDataUtilities
         ' y is perpendicular to z, so y × z completes a right-handed frame.
         Dim xVector As EspritGeometryBase.IComVector = ComGeometryUtilities.CrossProduct(yVector, axisVector, True)
 
-        Dim returnPlane As Esprit.Plane = PlaneUtilities.GetPlane(document, planeName, False)
+        Dim returnPlane As Esprit.Plane = PlaneUtilities.GetPlane(planeName, False)
         PlaneUtilities.SetOriginAndVectors(returnPlane, axisSegment.StartPoint, xVector, yVector, axisVector)
         Return returnPlane
     End Function
@@ -384,7 +384,7 @@ Public Class SolidUtilitiesActive
     ''' <param name="solidBody">A <see cref="EspritSolids.SolidBody">solid body</see> object.</param>
     ''' <returns>The <see cref="Esprit.Solid">solid</see>  object corresponding to the specified solid body.</returns>
     Public Shared Shadows Function GetSolid(solidBody As EspritSolids.ISolidBody) As Esprit.Solid
-        Return SolidUtilities.GetSolid(solidBody, DocumentManagerBase.ActiveDocument)
+        Return SolidUtilities.GetSolid(solidBody)
     End Function
     ''' <summary>
     ''' Retrieves the key for the corresponding solid.

@@ -7,11 +7,6 @@ Imports CallaNia.AnnexLibraries.EspritAnnexCommands
 Imports CallaNia.AnnexLibraries.MathAnnex
 Imports CallaNia.AnnexLibraries.UtilityAnnex
 
-Imports Esprit = Esprit
-Imports EspritConstants = EspritConstants
-Imports EspritFeatures = EspritFeatures
-Imports EspritGeometryBase = EspritGeometryBase
-Imports EspritSolids = EspritSolids
 
 Partial Public Class SolidEntityUtilities
 	''' <summary>
@@ -1090,7 +1085,7 @@ Partial Public Class SolidEntityUtilities
                        warningMessage = SolidEntityUtilities.EdgeTypeNotSupported
                    End If
 
-                   OutputWindowUtilities.WriteTrace(TraceLevel.Warning, StringUtilities.SafeFormat(warningMessage, SolidEntityUtilities.EdgeTypeNotSupported, geometry.Type.ToString()), Nothing)
+                   OutputWindowUtilities.WriteTrace(TraceLevel.Warning, StringUtilities.SafeFormat(warningMessage, SolidEntityUtilities.EdgeTypeNotSupported, geometry.Type.ToString()), CStr(Nothing))
                End Try
            Else
 
@@ -1101,7 +1096,7 @@ Partial Public Class SolidEntityUtilities
                    warningMessage = SolidEntityUtilities.EdgeTypeNotSupported
                End If
 
-               OutputWindowUtilities.WriteTrace(TraceLevel.Warning, StringUtilities.SafeFormat(warningMessage, SolidEntityUtilities.EdgeTypeNotSupported, TypeName(solidEdge.EdgeGeometry)), Nothing)
+               OutputWindowUtilities.WriteTrace(TraceLevel.Warning, StringUtilities.SafeFormat(warningMessage, SolidEntityUtilities.EdgeTypeNotSupported, TypeName(solidEdge.EdgeGeometry)), CStr(Nothing))
            End If
 
            Return False

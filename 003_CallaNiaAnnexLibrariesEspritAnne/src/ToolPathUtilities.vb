@@ -177,7 +177,7 @@ Public Class ToolPathUtilities
             ComGeometryUtilities.GetComPoint(xValues.Min, yValues.Min, zValues.Min),
             ComGeometryUtilities.GetComPoint(xValues.Max, yValues.Max, zValues.Max)}
 
-        Return ComGeometryUtilities.CombineBoxes(geoBoundingBox, monoBoundingBox)
+        Return ComGeometryUtilities.CombineBoxes({geoBoundingBox, monoBoundingBox})
     End Function  'GetBoundingBox
 
     ''' <summary> Returns an IEnumerable of base geometric objects useful for Toolpath data. </summary>

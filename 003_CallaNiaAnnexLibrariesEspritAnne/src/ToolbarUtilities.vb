@@ -143,11 +143,11 @@ Public Class ToolbarUtilities
         returnToolbar = Nothing
         Dim tempToolbar As Esprit.ToolBar = Nothing
 
-        Dim toolbarExists As Boolean = ToolbarExists(espritApplication, newLocalName, returnToolbar)
+        Dim toolbarExists As Boolean = ToolbarUtilities.ToolbarExists(espritApplication, newLocalName, returnToolbar)
 
         'Test if previous version of name exists, and then remove this toolbar.
         If Not String.Equals(newLocalName, previousName, StringComparison.OrdinalIgnoreCase) Then
-            Dim previousExists As Boolean = ToolbarExists(espritApplication, previousName, tempToolbar)
+            Dim previousExists As Boolean = ToolbarUtilities.ToolbarExists(espritApplication, previousName, tempToolbar)
 
             If previousExists Then
                 If toolbarExists Then
@@ -373,29 +373,5 @@ Public Class ToolbarUtilities
         Catch ex As Exception
             Return False
         End Try
-    End Function
-End Class
-''' <summary>
-''' Handy wrappers for ToolbarUtilities that remove the need for passing in the current application.
-''' </summary>
-''' <remarks>All methods work on the current active toolbars.</remarks>
-Public Class ToolbarUtilitiesActive
-    Inherits ToolbarUtilities
-
-    ''' <summary>
-    ''' Shadows hides every base overload of this name when called through this class. The
-    ''' application-taking overloads stay reachable through ToolbarUtilities.
-    ''' </summary>
-    Public Shared Shadows Function CreateToolbar(ByVal toolbarName As String, Optional ByVal makeVisible As Boolean = False) As Esprit.ToolBar
-        Return ToolbarUtilities.CreateToolbar(ApplicationManager.ActiveToolbars, toolbarName, makeVisible)
-    End Function
-    Public Shared Shadows Function GetToolbar(ByVal toolbarName As String, Optional ByVal toolbarNumber As Integer = 0) As Esprit.ToolBar
-        Return ToolbarUtilities.GetToolbar(ApplicationManager.ActiveToolbars, toolbarName, toolbarNumber)
-    End Function
-    Public Shared Shadows Sub RemoveToolbar(ByVal toolbarName As String)
-        ToolbarUtilities.RemoveToolbar(ApplicationManager.ActiveToolbars, toolbarName)
-    End Sub
-    Public Shared Shadows Function ToolbarExists(ByVal toolbarName As String, Optional ByRef returnToolbar As Esprit.ToolBar = Nothing) As Boolean
-        Return ToolbarUtilities.ToolbarExists(ApplicationManager.ActiveToolbars, toolbarName, returnToolbar)
     End Function
 End Class

@@ -1,4 +1,3 @@
-Imports ESPRIT = Esprit
 Imports MATH = CallaNia.AnnexLibraries.MathAnnex
 Imports UTIL = CallaNia.SharedLibraries.UtilityAnnex
 
@@ -26,7 +25,7 @@ Public Class VisualAttributeUtilities
     ''' 32768 and Blue (0,0,255) gives 16711680.
     ''' </summary>
     Private Shared Function ToUInt32(ByVal color As Drawing.Color) As UInteger
-        Return CType(Drawing.ColorTranslator.ToOle(color), UInteger)
+        Return CallaNia.AnnexLibraries.UtilityAnnex.ColorUtilities.ToUInt32(color)
     End Function
 
 #End Region
@@ -370,7 +369,7 @@ Public Class VisualAttributeUtilities
 
         ' ToList enumerates the source once before the loop. The colour was converted above, so
         ' every item reuses the same value and takes the UInteger overload.
-        comGeoBaseObjects.ToList(Of T).ForEach(
+        comGeoBaseObjects.ToList.ForEach(
             Sub(item) visualAttributes.Add(GetVisualAttribute(item, intColor, lineWeight, lineType, transparent)))
 
         Return visualAttributes

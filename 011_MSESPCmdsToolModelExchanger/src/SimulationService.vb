@@ -7,6 +7,16 @@ Imports MS.ESP.Utils.ExMachineDefinition
 Public Class SimulationService
     Inherits ISimulationService
 
+#Region "Variable"
+    Protected _Machine As IMachine
+    Protected _FullSimu As FullSimu
+    ''' <summary>
+    ''' The tool ID the host gives when no tool is selected (the same value as 003's
+    ''' ToolUtilities.UnselectedToolId).
+    ''' </summary>
+    Protected Const UnselectedTool As String = "--??????--"
+#End Region
+
 #Region "Constructor"
     Public Sub New(ByRef Connect As IConnect)
         MyBase.New(Connect)

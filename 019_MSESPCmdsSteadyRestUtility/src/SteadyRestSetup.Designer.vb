@@ -23,6 +23,7 @@ Partial Class SteadyRestSetup
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(SteadyRestSetup))
+        Me.components = New System.ComponentModel.Container()
         Me.ToolTipManager = New System.Windows.Forms.ToolTip(Me.components)
         Me.Panel1 = New System.Windows.Forms.Panel()
         Me.FrameType = New System.Windows.Forms.GroupBox()

@@ -246,3 +246,26 @@ Public Class OnTurretSteadyRest
 
 End Class
 #End Region
+
+
+#Region "Utility"
+''' <summary>
+''' What the command runs: the setup form over the command's steady rests and the steady rest
+''' files of the host's data folder "SteadyRest".
+''' </summary>
+Public Class SteadyRestUtility
+
+    Public Sub Initialize(ByRef Command As Command)
+        Dim FolderPath As String
+        Try
+            FolderPath = MS.ESP.Utils.PathUtilities.PathUtilities.GetDataFolder("SteadyRest")
+            Using Form As New SteadyRestSetup(Command, FolderPath)
+                Form.ShowDialog()
+            End Using
+        Catch ex As Exception
+            Throw ex
+        End Try
+    End Sub
+
+End Class
+#End Region

@@ -1,27 +1,10 @@
 // Stand-in for the add-in connection interface that the host calls on every add-in it loads
-// (the Extensibility interop assembly). Only what the add-ins and the host stand-in use.
-using System;
+// (the Extensibility interop assembly). The NuGet package Microsoft.VisualStudio.Interop, which
+// stdole's package brings in, already holds these very types (IDTExtensibility2 and its enums);
+// this assembly forwards to them, so that a project that uses stdole and the add-in interface
+// sees one Extensibility namespace.
+using System.Runtime.CompilerServices;
 
-namespace Extensibility
-{
-    public enum ext_ConnectMode
-    {
-        ext_cm_AfterStartup = 0,
-        ext_cm_Startup = 1,
-    }
-
-    public enum ext_DisconnectMode
-    {
-        ext_dm_HostShutdown = 0,
-        ext_dm_UserClosed = 1,
-    }
-
-    public interface IDTExtensibility2
-    {
-        void OnConnection(object Application, ext_ConnectMode ConnectMode, object AddInInst, ref Array custom);
-        void OnDisconnection(ext_DisconnectMode RemoveMode, ref Array custom);
-        void OnAddInsUpdate(ref Array custom);
-        void OnStartupComplete(ref Array custom);
-        void OnBeginShutdown(ref Array custom);
-    }
-}
+[assembly: TypeForwardedTo(typeof(Extensibility.ext_ConnectMode))]
+[assembly: TypeForwardedTo(typeof(Extensibility.ext_DisconnectMode))]
+[assembly: TypeForwardedTo(typeof(Extensibility.IDTExtensibility2))]

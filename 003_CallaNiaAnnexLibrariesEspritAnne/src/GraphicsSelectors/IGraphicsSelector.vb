@@ -13,6 +13,16 @@ Public Interface IGraphicsSelector
     '''     Represents the method to be called when selection has changed.
     ''' </summary>
     Delegate Sub SelectionChangedEventHandler(sender As Object, e As SelectionChangedEventArgs)
+
+    ''' <summary>
+    '''     Specifies a SelectionCompletedEventHandler to be called when selection completed.
+    ''' </summary>
+    Event SelectionCompleted As SelectionCompletedEventHandler
+
+    ''' <summary>
+    '''     Specifies a SelectionChangedEventHandler to be called when selection has changed.
+    ''' </summary>
+    Event SelectionChanged As SelectionChangedEventHandler
 End Interface
 
 ''' <summary>

@@ -29,14 +29,15 @@ namespace Esprit
             else if (int.TryParse(item.Key, out int k) && k >= _nextKey)
                 _nextKey = k + 1;
             item.Owner = _document;
+            if (item.Layer == null) item.Layer = _document.ActiveLayer;
             _items.Add(item);
-            OnCreate?.Invoke(new object[] { item });
+            OnCreate?.Invoke(new GraphicsArray(item));
         }
 
         public override void Remove(object index)
         {
             var item = index as GraphicObject ?? this[index];
-            if (_items.Remove(item)) OnDelete?.Invoke(new object[] { item });
+            if (_items.Remove(item)) OnDelete?.Invoke(new GraphicsArray(item));
         }
 
         private string NextKey()

@@ -20,12 +20,14 @@ namespace Esprit
             get
             {
                 var items = Items();
-                if (index is string s && !int.TryParse(s, out _))
+                if (index is string s)
                 {
+                    // A text is a Key or Name first (keys and names may be digits, e.g. "11");
+                    // only a text that names nothing is taken as a number.
                     foreach (var it in items)
                         if (string.Equals(KeyOf(it), s, StringComparison.OrdinalIgnoreCase) || string.Equals(NameOf(it), s, StringComparison.OrdinalIgnoreCase))
                             return it;
-                    throw new ArgumentException("No item named " + s);
+                    if (!int.TryParse(s, out _)) throw new ArgumentException("No item named " + s);
                 }
                 int i = Convert.ToInt32(index);
                 if (i < 1 || i > items.Count) throw new IndexOutOfRangeException("Item " + i + " of " + items.Count);

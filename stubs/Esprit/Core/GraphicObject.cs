@@ -6,7 +6,7 @@ using EspritConstants;
 
 namespace Esprit
 {
-    public interface IGraphicObject
+    public partial interface IGraphicObject
     {
         string Key { get; }
         espGraphicObjectType GraphicObjectType { get; }
@@ -21,7 +21,8 @@ namespace Esprit
 
         public int Color { get; set; }
 
-        public string Layer { get; set; }
+        /// <summary>The layer it is on (the document's active layer when added without one).</summary>
+        public Layer Layer { get; set; }
 
         public bool Grouped { get; set; }
 

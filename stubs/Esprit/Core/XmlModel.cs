@@ -45,6 +45,9 @@ namespace Esprit
             new XDocument(root).Save(fileName);
         }
 
+        /// <summary>One object as the document file writes it (e.g. an operation for CL output).</summary>
+        internal static XElement ToElement(object obj, Document doc) => WriteObject(obj, 0, doc);
+
         private static XElement WriteObject(object obj, int depth, Document doc)
         {
             var el = new XElement(obj.GetType().Name);

@@ -9,5 +9,17 @@ namespace EspritConstants
         espItalian = 3,
         espSpanish = 4,
         espJapanese = 5,
+        espBulgarian = 6,
+        espChinesePrc = 7,
+        espChineseTaiwan = 8,
+        espCzech = 9,
+        espHungarian = 10,
+        espKorean = 11,
+        espPolish = 12,
+        espPortugueseBrazil = 13,
+        espRussian = 14,
+        espSwedish = 15,
+        espTurkish = 16,
+        espDutchNetherlands = 17,
     }
 }

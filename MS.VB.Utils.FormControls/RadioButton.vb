@@ -1,0 +1,6 @@
+''' <summary>
+''' A radio button.
+''' </summary>
+Public Class RadioButton
+    Inherits System.Windows.Forms.RadioButton
+End Class

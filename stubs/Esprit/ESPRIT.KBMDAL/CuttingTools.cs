@@ -1,0 +1,13 @@
+// Stand-in for the host API: ESPRIT.KBMDAL's cutting tools of the knowledge base. The stand-in
+// has no knowledge base, so Fill finds none.
+using System;
+using System.Collections.Generic;
+
+namespace ESPRIT.KBMDAL.Collections.CuttingTools
+{
+    public partial class CuttingTools : List<CuttingTool>
+    {
+        /// <summary>Loads the cutting tools of the knowledge-base record with this id (none in the stand-in).</summary>
+        public void Fill(Guid id) => Clear();
+    }
+}

@@ -1,0 +1,7 @@
+// Stand-in for the host API: Esprit.Annotation as the interface IAnnotation.
+namespace Esprit
+{
+    public partial class Annotation : IAnnotation
+    {
+    }
+}

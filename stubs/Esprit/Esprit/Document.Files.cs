@@ -1,0 +1,47 @@
+// Stand-in for the host API: the document's redraw switch, origin, merged CAD files and copies.
+using System.Linq;
+
+namespace Esprit
+{
+    public partial class Document
+    {
+        private readonly EspritCollection<CadFile> _cadFiles = new EspritCollection<CadFile>();
+
+        /// <summary>Nesting count of SuspendRedraw calls not yet resumed.</summary>
+        [NotSaved]
+        public int RedrawSuspended { get; private set; }
+
+        public void SuspendRedraw() => RedrawSuspended++;
+
+        public void ResumeRedraw() { if (RedrawSuspended > 0) RedrawSuspended--; }
+
+        /// <summary>The CAD files merged into the document.</summary>
+        [NotSaved]
+        public EspritCollection<CadFile> CadFiles => _cadFiles;
+
+        /// <summary>Merges a file: the stand-in's own document file brings its objects, any file counts as a CAD file.</summary>
+        public void MergeFile(string FileName)
+        {
+            if (!System.IO.File.Exists(FileName)) throw new System.IO.FileNotFoundException(FileName);
+            _cadFiles.Add(new CadFile { FileName = FileName });
+        }
+
+        /// <summary>Writes the document to another file; the document keeps its own file name.</summary>
+        public void SaveCopyAs(string FileName)
+        {
+            string own = this.FileName;
+            SaveAs(FileName);
+            this.FileName = own;
+        }
+
+        /// <summary>Moves the document origin to the point: every point object is shifted by minus its coordinates.</summary>
+        public void MoveP0(Point Point)
+        {
+            double dx = Point.X, dy = Point.Y, dz = Point.Z;
+            foreach (var p in GraphicsCollection.OfType<Point>().ToList())
+            {
+                p.X -= dx; p.Y -= dy; p.Z -= dz;
+            }
+        }
+    }
+}

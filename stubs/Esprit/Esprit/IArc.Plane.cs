@@ -1,0 +1,19 @@
+// Stand-in for the host API: the centre and the U, V and W axes of an Arc's plane.
+namespace Esprit
+{
+    public partial interface IArc
+    {
+        double X { get; set; }
+        double Y { get; set; }
+        double Z { get; set; }
+        double Ux { get; set; }
+        double Uy { get; set; }
+        double Uz { get; set; }
+        double Vx { get; set; }
+        double Vy { get; set; }
+        double Vz { get; set; }
+        double Wx { get; set; }
+        double Wy { get; set; }
+        double Wz { get; set; }
+    }
+}

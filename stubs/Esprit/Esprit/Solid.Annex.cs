@@ -1,0 +1,7 @@
+// Stand-in for the host API: Esprit.Solid as the interface ISolid.
+namespace Esprit
+{
+    public partial class Solid : ISolid
+    {
+    }
+}

@@ -1,0 +1,20 @@
+// Stand-in for the host API: lengths and directions along features (by their elements).
+using System;
+using System.Collections.Generic;
+using EspritConstants;
+
+namespace EspritFeatures
+{
+    public partial class FeatureUtility
+    {
+        public espClockDirection Direction(object Feature) => espClockDirection.espCounterClockwise;
+
+        public double Length(object Feature) { double sum = 0; if (Feature is ComFeature f) foreach (var e in f.Elements) if (e.ElementObject is EspritGeometryBase.IComCurve c) sum += c.Length; return sum; }
+
+        /// <summary>The 1-based element at a length along the feature, and the length along that element.</summary>
+        public int ElementAlong(object Feature, double LengthAlong, ref double LengthAlongElement) { LengthAlongElement = 0; var f = Feature as ComFeature; if (f == null) return 0; double rest = LengthAlong; for (int i = 1; i <= f.Count; i++) { double len = (f[i].ElementObject as EspritGeometryBase.IComCurve)?.Length ?? 0; if (rest <= len || i == f.Count) { LengthAlongElement = rest; return i; } rest -= len; } return 0; }
+
+        /// <summary>The length along the feature to the point (needs the host's projection: 0 here).</summary>
+        public double LengthAlong(object Feature, EspritGeometryBase.IComPoint Point) => 0;
+    }
+}

@@ -1,0 +1,10 @@
+// Stand-in for the host API: EspritGeometryBase.IComCurve (a host interface).
+using System;
+using System.Collections.Generic;
+
+namespace EspritGeometryBase
+{
+    public partial interface IComCurve
+    {
+    }
+}

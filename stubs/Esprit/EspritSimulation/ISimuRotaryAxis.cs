@@ -1,0 +1,7 @@
+// Stand-in for the host API: EspritSimulation.ISimuRotaryAxis (a host interface).
+namespace EspritSimulation
+{
+    public partial interface ISimuRotaryAxis : ISimuAxis
+    {
+    }
+}

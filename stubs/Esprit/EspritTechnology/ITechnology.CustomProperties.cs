@@ -1,0 +1,8 @@
+// Stand-in for the host API: a technology's custom properties.
+namespace EspritTechnology
+{
+    public partial interface ITechnology
+    {
+        EspritProperties.CustomProperties CustomProperties { get; }
+    }
+}

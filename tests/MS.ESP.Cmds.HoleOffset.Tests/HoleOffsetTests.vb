@@ -1,0 +1,84 @@
+Imports System.IO
+Imports Xunit
+
+''' <summary>
+''' HoleOffset run by the host stand-in: a document with a hole feature of three points on the XY
+''' plane and a line at Z 7.5 along X.
+''' </summary>
+Public Class HoleOffsetTests
+
+    Private Const ProgId As String = "MS.ESP.Cmds.HoleOffset.Connect"
+    Private Const CommandName As String = "Hole Offset"
+
+    Private Shared Function _WriteDocument() As String
+        Dim FileName As String = Path.Combine(Path.GetTempPath(), "HoleOffset" & Guid.NewGuid().ToString("N") & ".xml")
+        Dim Document As XElement = _
+            <Document MachiningType="espMill">
+                <Plane Key="1" Name="XYZ"/>
+                <FeaturePtop Key="2" Name="Holes" Plane="#1">
+                    <Points>
+                        <Point X="0" Y="0" Z="0"/>
+                        <Point X="10" Y="0" Z="0"/>
+                        <Point X="10" Y="10" Z="0"/>
+                    </Points>
+                </FeaturePtop>
+                <Line Key="3" X="0" Y="-5" Z="7.5" Ux="1" Uy="0" Uz="0"/>
+            </Document>
+        Document.Save(FileName)
+        Return FileName
+    End Function
+
+    Private Shared Function _Run(ParamArray Picks() As String) As XElement
+        Dim Input As String = _WriteDocument()
+        Dim Output As String = Path.ChangeExtension(Input, ".out.xml")
+        Dim Args As New List(Of String) From {"--addin", ProgId, "--open", Input}
+        For Each Key As String In Picks
+            Args.Add("--pick") : Args.Add(Key)
+        Next
+        Args.AddRange({"--run", CommandName, "--save", Output})
+        Assert.Equal(0, New EspritHost.Host().Run(Args.ToArray()))
+        Return XElement.Load(Output)
+    End Function
+
+    Private Shared Function _PointsZ(ByVal Document As XElement) As Double()
+        Return Document.<FeaturePtop>.<Points>.<Point>.Select(Function(P) CDbl(Val(P.@Z))).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub MovesTheHolePointsOntoTheLineAlongTheHoleAxis()
+        Dim Document As XElement = _Run("2", "3")
+        Assert.Equal({7.5, 7.5, 7.5}, _PointsZ(Document))
+        Assert.Equal({"0", "10", "10"}, Document.<FeaturePtop>.<Points>.<Point>.Select(Function(P) P.@X).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub CancelledReferencePickEndsTheCommandWithTheDocumentUnchanged()
+        Dim Document As XElement = _Run("2")
+        Assert.Equal({0.0, 0.0, 0.0}, _PointsZ(Document))
+    End Sub
+
+    <Fact>
+    Public Sub NoOffsetDistanceWithoutAPlane()
+        Dim Application As New Esprit.Application
+        Dim Document As Esprit.Document = Application.NewDocument()
+        Dim PTop As Esprit.FeaturePtop = Document.FeaturePtops.Add(New Esprit.Point(0, 0, 0))
+        Assert.Null(PTopOffsetStrategyFactory.Create(Document, PTop))
+    End Sub
+
+    <Fact>
+    Public Sub ArcReferenceUsesTheHeightOfItsCentreAlongATiltedAxis()
+        Dim Application As New Esprit.Application
+        Dim Document As Esprit.Document = Application.NewDocument()
+        Dim PTop As Esprit.FeaturePtop = Document.FeaturePtops.Add(New Esprit.Point(0, 0, 0))
+        PTop.Plane = Document.Planes.Add("Tilted")
+        With PTop.Plane
+            .Wx = 1 : .Wy = 0 : .Wz = 1
+        End With
+        Dim Arc As New Esprit.Arc With {.X = 4, .Y = 3, .Z = 0, .Radius = 2}
+        PTopOffsetStrategyFactory.Create(Document, PTop).OffsetPtop(Arc)
+        Assert.Equal(2.0, PTop.Item(1).X, 9)
+        Assert.Equal(0.0, PTop.Item(1).Y, 9)
+        Assert.Equal(2.0, PTop.Item(1).Z, 9)
+    End Sub
+
+End Class
