@@ -2,14 +2,14 @@ Imports MS.ESP.Utils.ExMachineDefinition
 
 Public Class MachineTests
 
-    Private Shared ReadOnly _Folder As String = Path.GetDirectoryName(GetType(MachineTests).Assembly.Location)
+    Private Shared ReadOnly _Folder As String = Path.GetDirectoryName(New Uri(GetType(MachineTests).Assembly.CodeBase).LocalPath)
 
     ''' <summary>
     ''' Opens the example lathe document (two turrets, three tools) with a clean USER folder.
     ''' </summary>
     Friend Shared Function OpenLathe() As Esprit.Document
         EspritHost.Host.SetInstallFolder()
-        MS.VB.Utils.ExplorerUtilities.FolderEx.Delete(Path.Combine(_Folder, "USER", "ToolModelExchanger"))
+        MS.VB.Utils.ExplorerUtilities.FolderEx.Delete(Path.Combine(MS.ESP.Utils.PathUtilities.PathUtilities.GetUSERFolder(), "ToolModelExchanger"))
         Return New Esprit.Application().OpenDocument(Path.Combine(_Folder, "examples", "Lathe.xml"))
     End Function
 

@@ -9,7 +9,8 @@ namespace Esprit
     {
         private readonly List<ITechnology> _insertedTechnologies = new List<ITechnology>();
 
-        public ITechnology Technology { get; set; }
+        /// <summary>The operation's technology (the host gives every operation one).</summary>
+        public ITechnology Technology { get; set; } = new Technology();
 
         [NotSaved]
         public ToolPath ToolPath { get; } = new ToolPath();
