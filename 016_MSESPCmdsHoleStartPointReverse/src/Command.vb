@@ -5,7 +5,6 @@ Imports System.Reflection
 
 Imports MS.ESP.Templates
 
-Imports ESPRIT = Esprit
 Imports ESPRITCONST = EspritConstants
 Imports ESPRITPROP = EspritProperties
 

@@ -1,6 +1,5 @@
 Imports System.IO
 
-Imports ESPRIT = Esprit
 
 Imports MS.ESP.Templates
 Imports MS.ESP.Utils

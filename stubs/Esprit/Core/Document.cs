@@ -29,7 +29,7 @@ namespace Esprit
             else if (int.TryParse(item.Key, out int k) && k >= _nextKey)
                 _nextKey = k + 1;
             item.Owner = _document;
-            if (item.Layer == null) item.Layer = _document.ActiveLayer;
+            if (item.Layer == null && !_document.Loading) item.Layer = _document.ActiveLayer;
             _items.Add(item);
             OnCreate?.Invoke(new GraphicsArray(item));
         }

@@ -118,6 +118,7 @@ namespace Esprit
         internal static void Load(Document doc, string fileName)
         {
             var root = XDocument.Load(fileName).Root;
+            doc.Loading = true;
             var pending = new List<Tuple<GraphicObject, XElement>>();
             foreach (var el in root.Elements())
             {
@@ -130,6 +131,8 @@ namespace Esprit
             }
             ReadValues(root, doc, doc);
             foreach (var p in pending) ReadValues(p.Item2, p.Item1, doc);
+            doc.Loading = false;
+            doc.ResolveLayers();
         }
 
         /// <summary>Creates an object, passing the document where its constructor asks for one.</summary>

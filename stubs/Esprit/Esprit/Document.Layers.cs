@@ -27,5 +27,31 @@ namespace Esprit
             get { if (_layers == null) _ = Layers; return _activeLayer; }
             set { _activeLayer = value; }
         }
+
+        /// <summary>True while the document's file is read (objects then keep the layer read with them).</summary>
+        internal bool Loading { get; set; }
+
+        /// <summary>
+        /// After reading the file: each object's layer, read as a copy, becomes the document's layer
+        /// of that name (added, with the copy's visibility, when the document has none); an object
+        /// read without a layer goes on the active layer.
+        /// </summary>
+        internal void ResolveLayers()
+        {
+            foreach (var item in GraphicsCollection)
+            {
+                var read = item.Layer;
+                if (read == null) { item.Layer = ActiveLayer; continue; }
+                Layer layer = null;
+                foreach (var existing in Layers)
+                    if (string.Equals(existing.Name, read.Name, System.StringComparison.OrdinalIgnoreCase)) { layer = existing; break; }
+                if (layer == null)
+                {
+                    layer = Layers.Add(read.Name);
+                    layer.Visible = read.Visible;
+                }
+                item.Layer = layer;
+            }
+        }
     }
 }
