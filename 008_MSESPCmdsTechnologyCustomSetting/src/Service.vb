@@ -11,6 +11,7 @@ Imports MS.ESP.Utils.PathUtilities
 Public Class Service
     Inherits Templates.ITechnologyService
 
+    Private _CustomSettings As SortedDictionary(Of Integer, CustomSetting)
 
     Public Sub New(ByRef Connect As IConnect)
 
@@ -44,7 +45,7 @@ Public Class Service
     End Sub
 
 
-    Private Sub _TechnologyUtility_OnEdit(ByVal Technology As Object, ByVal TechEditType As EspritConstants.espTechEditType, ByRef Override As Boolean, ByRef ResultCode As Integer)
+    Private Sub _TechnologyUtility_OnEdit(ByVal Technology As Object, ByVal TechEditType As EspritConstants.espTechEditType, ByRef Override As Boolean, ByRef ResultCode As Integer) Handles _TechnologyUtility.OnEdit
 
         ' Errors never interrupt the edit: a failing statement is skipped and the rest of the
         ' handler still runs.

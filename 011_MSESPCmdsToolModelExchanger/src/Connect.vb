@@ -1,12 +1,11 @@
-Imports System.Runtime.InteropServices
-
 Imports MS.ESP.Templates
 
 ''' <summary>
-''' The add-in of the tool model exchanger: its command and the technology and simulation
-''' services that keep the tools' holder models in step.
+''' The add-in the host loads for this part (--addin MS.ESP.Cmds.ToolModelExchanger.Connect): the
+''' command and the technology and simulation services that keep the tools' holder models in step.
 ''' </summary>
-<ProgId("MS.ESP.Cmds.ToolModelExchanger.Connect")> _
+<System.Runtime.InteropServices.ComVisible(True)> _
+<System.Runtime.InteropServices.ProgId("MS.ESP.Cmds.ToolModelExchanger.Connect")> _
 Public Class Connect
     Inherits IConnect
 

@@ -1,11 +1,10 @@
-Imports System.Runtime.InteropServices
-
 Imports MS.ESP.Templates
 
 ''' <summary>
-''' The add-in of the simulation data export command.
+''' The add-in the host loads for this part (--addin MS.ESP.Cmds.SimDataTransportation.Connect).
 ''' </summary>
-<ProgId("MS.ESP.Cmds.SimDataTransportation.Connect")> _
+<System.Runtime.InteropServices.ComVisible(True)> _
+<System.Runtime.InteropServices.ProgId("MS.ESP.Cmds.SimDataTransportation.Connect")> _
 Public Class Connect
     Inherits IConnect
 

@@ -172,7 +172,7 @@ Public Class Command
 
    Private Sub CopyCadFeatureProperties(ByVal sourceFeature As ESPRIT.IFeature, ByVal destinationFeature As ESPRIT.IFeature)
      Dim sourceCustomProperties As ESPRITPROP.CustomProperties
-     Dim sourceCustomProperty As ESPRITPROP.CustomProperties
+     Dim sourceCustomProperty As ESPRITPROP.CustomProperty
      Dim destinationCustomProperties As ESPRITPROP.CustomProperties
      Dim destinationCustomProperty As ESPRITPROP.CustomProperty
 
@@ -181,7 +181,7 @@ Public Class Command
      Try
        ' Item throws when the property is absent, so a missing "CAD Feature" leaves
        ' sourceCustomProperty as Nothing.
-       sourceCustomProperty = DirectCast(sourceCustomProperties.Item("CAD Feature"), ESPRITPROP.CustomProperties)
+       sourceCustomProperty = DirectCast(sourceCustomProperties.Item("CAD Feature"), ESPRITPROP.CustomProperty)
      Catch ex As Exception
      End Try
 

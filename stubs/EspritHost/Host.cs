@@ -6,12 +6,14 @@
 // and disconnects the add-ins.
 //
 //   EspritHost.exe --addin PROGID [--addin PROGID ...] [--open FILE] [--pick KEY ...]
-//                  [--run NAME] [--post FILE] [--simulate FILE] [--rename-tool OLD=NEW]
-//                  [--delete-tool ID] [--save FILE]
+//                  [--run NAME] [--edit KEY] [--post FILE] [--simulate FILE]
+//                  [--rename-tool OLD=NEW] [--delete-tool ID] [--save FILE]
 //
 //   --open FILE  opens the stand-in's XML document (AfterDocumentOpen; AfterTemplateOpen for .est)
 //   --pick KEY   queues what the user picks when a command asks (an object's Key)
 //   --run NAME   runs the add-in command registered under NAME (a disabled command is not run)
+//   --edit KEY   the user opens the technology editor on the operation with Key KEY, or else on
+//                the tool with ID KEY (TechnologyUtility.OnEdit)
 //   --post FILE  CL output of every operation to FILE (BeforeClfileOutput/AfterClfileOutput)
 //   --simulate FILE  simulates every tool (Simulation.OnBegin, then OnSimulateTool per tool) and
 //                writes the simulation's tools with their holders to FILE
@@ -64,6 +66,7 @@ namespace EspritHost
                         case "--open": Application.OpenDocument(value); break;
                         case "--pick": Application.QueuePick(value); break;
                         case "--run": ok &= RunCommand(value); break;
+                        case "--edit": EditTechnology(value); break;
                         case "--post": Application.Document.Operations.OutputClfile(value); break;
                         case "--simulate": Simulate(value); break;
                         case "--rename-tool": RenameTool(value); break;

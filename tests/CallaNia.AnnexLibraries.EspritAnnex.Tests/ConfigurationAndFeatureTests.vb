@@ -1,6 +1,10 @@
 Imports Xunit
 Imports CallaNia.AnnexLibraries.EspritAnnex
 
+' The library keeps one host application and document for the process (EspritManager), so the
+' test classes of this assembly run one after another.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' Saved suppression configurations (ConfigurationManager) on a document the host opens, and
 ''' the start renumbering of point features (FeatureUtilities.ChangeStartElement).

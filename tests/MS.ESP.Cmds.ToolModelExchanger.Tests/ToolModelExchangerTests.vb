@@ -90,11 +90,11 @@ Public Class ToolModelExchangerTests
         Next
         Data.Export(Output)
 
-        Dim Lines As String() = File.ReadAllLines(Output)
-        Assert.Equal({"TOOL", "Drill-10", "1", "2", "0", "0", "0"}, Lines(0).Split(vbTab))
-        Assert.StartsWith("HOLDER" & vbTab & "holder" & vbTab, Lines(1))
-        Assert.Equal({"TOOL", "EndMill-12", "2", "1", "0", "0", "0"}, Lines(2).Split(vbTab))
-        Assert.StartsWith("TOOL" & vbTab & "OD-Rough", Lines(3))
+        Dim Tools As List(Of XElement) = XDocument.Load(Output).Root.Element("Tools").Elements("Tool").ToList
+        Assert.Equal({"Drill-10", "EndMill-12", "OD-Rough"}, Tools.Select(Function(Tool) Tool.Attribute("ID").Value))
+        Assert.Equal("2", Tools(0).Attribute("Station").Value)
+        Assert.Equal("holder", Tools(0).Element("Holder").Attribute("Name").Value)
+        Assert.Empty(Tools(2).Elements("Holder"))
     End Sub
 
 End Class

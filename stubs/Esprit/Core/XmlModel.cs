@@ -97,7 +97,8 @@ namespace Esprit
                     }
                     if (child.HasElements) el.Add(child);
                 }
-                else if (settable && !(value is IEnumerable))
+                // A technology is an object with values that also lists its parameters.
+                else if (settable && (!(value is IEnumerable) || value is EspritTechnology.ITechnology))
                 {
                     var child = new XElement(p.Name);
                     if (value.GetType() != type) child.SetAttributeValue("_type", value.GetType().FullName);
