@@ -87,4 +87,22 @@ Public Class AddInUtilities
 
     End Function
 
+    ''' <summary>
+    '''     Returns true if object is not null, false otherwise; the error goes to the output window
+    '''     of the document's application.
+    ''' </summary>
+    ''' <param name="document">The document the object belongs to.</param>
+    ''' <param name="testObject">Object to test.</param>
+    ''' <param name="objectDescription">Object description to be used in the error message.</param>
+    Public Shared Function MemberExists(ByVal document As Esprit.Document, ByVal testObject As Object, ByVal objectDescription As String) As Boolean
+        If testObject Is Nothing Then
+            Dim message As String = If(ResourcesUtilities.GetString(My.Resources.ResourceManager, "MemberDoesNotExistError", My.Resources.Culture), MemberDoesNotExistError)
+
+            OutputWindowUtilities.WriteTrace(document.Application, TraceLevel.Error, StringUtilities.SafeFormat(message, MemberDoesNotExistError, objectDescription))
+            Return False
+        End If
+        Return True
+
+    End Function
+
 End Class

@@ -280,6 +280,19 @@ Public Class OutputWindowUtilities
     End Sub
 
 
+    ''' <summary>
+    ''' Writes to the output window of the given application, for callers that hold the application
+    ''' rather than the manager. The level test and the caller prefix are those of the forms above.
+    ''' </summary>
+    Public Shared Sub WriteTrace(ByVal application As Esprit.Application, ByVal minimumTraceLevel As TraceLevel,
+                                 ByVal traceMessage As String)
+        If OutputWindowUtilities.TraceLevel >= minimumTraceLevel Then
+            Dim callerName As String = System.Reflection.Assembly.GetCallingAssembly().GetName().Name
+            application.OutputWindow.Text(callerName & ": " & traceMessage & vbCrLf)
+        End If
+    End Sub
+
+
     Public Shared Sub WriteValue(ByVal description As String, ByVal value As Object)
 
         ' Only String values pass through StringUtilities.QuoteMe. Other values are appended

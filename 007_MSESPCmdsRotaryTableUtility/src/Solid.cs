@@ -45,11 +45,11 @@ namespace MS.ESP.Cmds.RotaryTableUtility
             try
             {
                 string lAttributeName = "Name";
-                XMLReadUtilities.GetAttribute(ref XmlNode, ref lAttributeName, ref _Name, false);
+                XMLReadUtilities.GetAttribute(XmlNode, lAttributeName, ref _Name, false);
 
-                lDir = Path.GetDirectoryName(XmlNode.BaseURI.Remove(0, 8));
+                lDir = Path.GetDirectoryName(new Uri(XmlNode.BaseURI).LocalPath);
                 lAttributeName = "FileName";
-                XMLReadUtilities.GetAttribute(ref XmlNode, ref lAttributeName, ref lFileName, false);
+                XMLReadUtilities.GetAttribute(XmlNode, lAttributeName, ref lFileName, false);
                 _FilePath = Path.Combine(lDir, lFileName);
             }
             catch (Exception ex)
@@ -128,7 +128,7 @@ namespace MS.ESP.Cmds.RotaryTableUtility
                     lSimulation.Pause();
                     Esprit.SimulationSolid lSimulationSolid = lSimulation[_Name];
                     lSimulationSolid.SaveToStlFile(lSTLFilePath, true);
-                    Application.DoEvents();
+                    System.Windows.Forms.Application.DoEvents();
                     lSimulation.Stop();
                     lSimulation.Remove(_Name);
                 }

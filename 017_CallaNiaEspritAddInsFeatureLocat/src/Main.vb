@@ -100,13 +100,13 @@ Module Main
       Dim featurePosition As espFeaturePosition = FindFeaturePosition(featureChain)
 
       ' Set the cl code for feature direction Z:
-      EspritAnnex.TechnologyParameterUtilities.TrySetIntegerCLCode(technology, featureDirectionZCLCode, FeatureDirectionZName, featureDirection(0))
+      EspritAnnex.TechnologyParameterUtilities.TrySetIntegerCLCode(technology, featureDirectionZCLCode, featureDirection(0), FeatureDirectionZName)
 
       ' Set the cl code for feature direction X:
-      EspritAnnex.TechnologyParameterUtilities.TrySetIntegerCLCode(technology, featureDirectionXCLCode, FeatureDirectionXName, featureDirection(1))
+      EspritAnnex.TechnologyParameterUtilities.TrySetIntegerCLCode(technology, featureDirectionXCLCode, featureDirection(1), FeatureDirectionXName)
 
       ' Set the cl code for feature position:
-      EspritAnnex.TechnologyParameterUtilities.TrySetIntegerCLCode(technology, featurePositionCLCode, FeaturePositionName, featurePosition)
+      EspritAnnex.TechnologyParameterUtilities.TrySetIntegerCLCode(technology, featurePositionCLCode, featurePosition, FeaturePositionName)
 
     End Select
 

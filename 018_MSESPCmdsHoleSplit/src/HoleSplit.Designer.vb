@@ -141,14 +141,14 @@ Partial Class HoleSplit
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents LblFeature As System.Windows.Forms.Label
-    Friend WithEvents cmdSelect As System.Windows.Forms.Button
-    Friend WithEvents LblSet1 As System.Windows.Forms.Label
-    Friend WithEvents LblSet2 As System.Windows.Forms.Label
-    Friend WithEvents LstSet1 As System.Windows.Forms.ListBox
-    Friend WithEvents LstSet2 As System.Windows.Forms.ListBox
-    Friend WithEvents cmdToSet2 As System.Windows.Forms.Button
-    Friend WithEvents cmdToSet1 As System.Windows.Forms.Button
-    Friend WithEvents cmdSplit As System.Windows.Forms.Button
-    Friend WithEvents cmdClose As System.Windows.Forms.Button
+    Public WithEvents LblFeature As System.Windows.Forms.Label
+    Public WithEvents cmdSelect As System.Windows.Forms.Button
+    Public WithEvents LblSet1 As System.Windows.Forms.Label
+    Public WithEvents LblSet2 As System.Windows.Forms.Label
+    Public WithEvents LstSet1 As System.Windows.Forms.ListBox
+    Public WithEvents LstSet2 As System.Windows.Forms.ListBox
+    Public WithEvents cmdToSet2 As System.Windows.Forms.Button
+    Public WithEvents cmdToSet1 As System.Windows.Forms.Button
+    Public WithEvents cmdSplit As System.Windows.Forms.Button
+    Public WithEvents cmdClose As System.Windows.Forms.Button
 End Class

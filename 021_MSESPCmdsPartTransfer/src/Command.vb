@@ -14,6 +14,11 @@ Public Class Command
     ''' the second.
     ''' </summary>
     Protected _Templates As New SortedList(Of String, Template)
+    ''' <summary>
+    ''' Stays Nothing when the folder does not exist; it is set only once, so a folder created later
+    ''' is not picked up.
+    ''' </summary>
+    Private _TemplatePath As String
 #End Region
 
 #Region " Properties "
@@ -86,9 +91,7 @@ Public Class Command
     Protected Overrides Sub SetEnabled()
         MyBase.SetEnabled()
 
-        ' Assigned after the base call, so the sub spindle check alone decides _IsEnabled and
-        ' replaces whatever the base computed.
-        _IsEnabled = IsSubSpindleExisting(_Document)
+        _IsEnabled = _IsEnabled AndAlso IsSubSpindleExisting(_Document)
     End Sub
 
     Private Sub SetTemplatePath()
@@ -192,7 +195,7 @@ Public Class Command
     End Sub
 
     ''' <summary>
-    ''' True when a counter-spindle simulation solid named exactly "Sub Stock" is on a spindle whose
+    ''' True when a stock simulation solid named exactly "Sub Stock" is on a spindle whose
     ''' name contains "Main". Both comparisons are case-sensitive. An error ends the scan with the
     ''' result found so far.
     ''' </summary>
@@ -206,7 +209,7 @@ Public Class Command
             For i = 1 To _Document.Simulation.Count
                 SimulationSolid = _Document.Simulation.Item(i)
 
-                If SimulationSolid.Type <> EspritConstants.espSimSolidType.espCounter Then Continue For
+                If SimulationSolid.Type <> EspritConstants.espSimSolidType.espSimSolidStock Then Continue For
                 If SimulationSolid.Name <> "Sub Stock" Then Continue For
                 If SimulationSolid.Spindle.Name.Contains("Main") = False Then Continue For
 

@@ -1,5 +1,4 @@
 Imports System.IO
-Imports Esprit = ESPRIT
 Imports System.Xml
 Imports MS.VB.Utils.XMLUtilities
 Imports MS.ESP.Utils.ESPRITUtilities
@@ -7,37 +6,6 @@ Imports MS.ESP.Utils.PathUtilities
 
 Public Class Command
     Inherits MS.ESP.Templates.ICommand
-
-#Region "Control Events"
-
-    Protected Overrides ReadOnly Property _Application() As ESPRIT.Application
-        Get
-            Return MyBase._Application
-        End Get
-    End Property
-
-    ''' <summary>
-    ''' Base handling runs first, then AddHandlers, for every opened document.
-    ''' </summary>
-    Protected Shadows Sub _Application_AfterDocumentOpen(ByVal FileName As String)
-        MyBase._Application_AfterDocumentOpen(FileName)
-
-        AddHandlers()
-    End Sub
-
-    Protected Shadows Sub _Application_AfterNewDocumentOpen()
-        MyBase._Application_AfterNewDocumentOpen()
-
-        AddHandlers()
-    End Sub
-
-    Protected Shadows Sub _Application_AfterTemplateOpen(ByVal FileName As String)
-        MyBase._Application_AfterTemplateOpen(FileName)
-
-        AddHandlers()
-    End Sub
-
-#End Region
 
 #Region "Class Members"
 
@@ -235,7 +203,7 @@ Public Class Command
     ''' Adds the extra codes just before an operation's CL file output; the matching handler below
     ''' removes them after output.
     ''' </summary>
-    Private Sub _Operations_BeforeClfileOutput(ByVal Operation As Object)
+    Private Sub _Operations_BeforeClfileOutput(ByVal Operation As Object) Handles _Operations.BeforeClfileOutput
 
         Dim ExtraSettingFactory As New ExtraSettingFactory
         ExtraSettingFactory.AddCLCodes(Operation)
@@ -246,7 +214,7 @@ Public Class Command
     ''' Removes the codes added before output, using a new factory, so no state is carried between
     ''' the two handlers.
     ''' </summary>
-    Private Sub _Operations_AfterClfileOutput(ByVal Operation As Object)
+    Private Sub _Operations_AfterClfileOutput(ByVal Operation As Object) Handles _Operations.AfterClfileOutput
 
         Dim ExtraSettingFactory As New ExtraSettingFactory
         ExtraSettingFactory.DeleteCLCodes(Operation)

@@ -14,7 +14,7 @@
 //   --run NAME   runs the add-in command registered under NAME (a disabled command is not run)
 //   --edit KEY   the user opens the technology editor on the operation with Key KEY, or else on
 //                the tool with ID KEY (TechnologyUtility.OnEdit)
-//   --post FILE  CL output of every operation to FILE (BeforeClfileOutput/AfterClfileOutput)
+//   --post FILE  CL output of every operation to FILE (BeforeCommandRun, then BeforeClfileOutput/AfterClfileOutput)
 //   --simulate FILE  simulates every tool (Simulation.OnBegin, then OnSimulateTool per tool) and
 //                writes the simulation's tools with their holders to FILE
 //   --rename-tool OLD=NEW  the user renames tool OLD to NEW (Tools.OnModify)
@@ -67,7 +67,7 @@ namespace EspritHost
                         case "--pick": Application.QueuePick(value); break;
                         case "--run": ok &= RunCommand(value); break;
                         case "--edit": EditTechnology(value); break;
-                        case "--post": Application.Document.Operations.OutputClfile(value); break;
+                        case "--post": Post(value); break;
                         case "--simulate": Simulate(value); break;
                         case "--rename-tool": RenameTool(value); break;
                         case "--delete-tool": Application.Document.Tools.Remove(value); break;

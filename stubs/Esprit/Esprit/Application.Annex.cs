@@ -19,8 +19,27 @@ namespace Esprit
 
         public EspritTools.Tools Tools => _tools ?? (_tools = new EspritTools.Tools());
 
-        /// <summary>The main window's handle (none in the stand-in).</summary>
-        public int HWND => 0;
+        private System.Windows.Forms.Form _mainWindow;
+
+        /// <summary>
+        /// The main window's handle: a hidden window of the stand-in, made when first asked for, so
+        /// that forms can be shown owned by it (0 where no window can be made, e.g. no display).
+        /// </summary>
+        public int HWND
+        {
+            get
+            {
+                try
+                {
+                    if (_mainWindow == null) _mainWindow = new System.Windows.Forms.Form { ShowInTaskbar = false, Text = "Host" };
+                    return _mainWindow.Handle.ToInt32();
+                }
+                catch (Exception)
+                {
+                    return 0;
+                }
+            }
+        }
 
         private ESPRIT.NetApi.Ribbon.Ribbon _ribbon;
 

@@ -21,7 +21,7 @@ namespace Esprit
         public EspritProperties.CustomProperties CustomProperties => _customProperties ?? (_customProperties = new EspritProperties.CustomProperties());
 
         [NotSaved]
-        public FeatureRecognition FeatureRecognition => _featureRecognition ?? (_featureRecognition = new FeatureRecognition());
+        public FeatureRecognition FeatureRecognition => _featureRecognition ?? (_featureRecognition = new FeatureRecognition { Owner = this });
 
         [NotSaved]
         public PartOperations PartOperations => _partOperations ?? (_partOperations = new PartOperations(this));

@@ -15,20 +15,28 @@ namespace Esprit
 
         public void ResumeRedraw() { if (RedrawSuspended > 0) RedrawSuspended--; }
 
-        /// <summary>The CAD files merged into the document.</summary>
-        [NotSaved]
+        /// <summary>The CAD files merged into the document (saved with it, with their features).</summary>
         public EspritCollection<CadFile> CadFiles => _cadFiles;
 
-        /// <summary>Merges a file: the stand-in's own document file brings its objects, any file counts as a CAD file.</summary>
+        /// <summary>Merges a file: the stand-in's own document file brings its objects, any file counts as a CAD file.
+        /// A solid model file (any file but an .xml document) becomes a solid of the document.</summary>
         public void MergeFile(string FileName)
         {
             if (!System.IO.File.Exists(FileName)) throw new System.IO.FileNotFoundException(FileName);
             _cadFiles.Add(new CadFile { FileName = FileName });
+            if (!string.Equals(System.IO.Path.GetExtension(FileName), ".xml", System.StringComparison.OrdinalIgnoreCase))
+                GraphicsCollection.Add(new Solid());
         }
 
-        /// <summary>Writes the document to another file; the document keeps its own file name.</summary>
+        /// <summary>Writes the document to another file; the document keeps its own file name. An .stl
+        /// file takes the selection group's objects as an ASCII STL (the stand-in has no facets to write).</summary>
         public void SaveCopyAs(string FileName)
         {
+            if (string.Equals(System.IO.Path.GetExtension(FileName), ".stl", System.StringComparison.OrdinalIgnoreCase))
+            {
+                System.IO.File.WriteAllText(FileName, "solid " + Name + "\nendsolid " + Name + "\n");
+                return;
+            }
             string own = this.FileName;
             SaveAs(FileName);
             this.FileName = own;

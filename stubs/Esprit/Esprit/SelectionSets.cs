@@ -1,6 +1,7 @@
 // Stand-in for the host API: Esprit.SelectionSets, the document's named selection sets.
 using System;
 using System.Collections.Generic;
+using System.Linq;
 
 namespace Esprit
 {
@@ -17,9 +18,10 @@ namespace Esprit
             return set;
         }
 
-        /// <summary>Removes the set by name or number (an unknown one throws, as Item does).</summary>
+        /// <summary>Removes the set by name or number; an unknown name leaves the sets as they are.</summary>
         public override void Remove(object index)
         {
+            if (index is string name && !_items.Any(s => string.Equals(s.Name, name, StringComparison.OrdinalIgnoreCase))) return;
             _items.Remove(index as SelectionSet ?? this[index]);
         }
     }

@@ -5,8 +5,8 @@ namespace Esprit
     {
         public WorkCoordinates(Document document) : base(document) { }
 
-        /// <summary>Creates a work coordinate with this name (on a new plane of the same name).</summary>
+        /// <summary>Creates a work coordinate with this name on the active plane (without one, on a new plane of the same name).</summary>
         public WorkCoordinate Add(string Name) =>
-            Create(new WorkCoordinate { Name = Name ?? "", Plane = new Plane { Name = Name ?? "" } });
+            Create(new WorkCoordinate { Name = Name ?? "", Plane = _document.ActivePlane ?? new Plane { Name = Name ?? "" } });
     }
 }

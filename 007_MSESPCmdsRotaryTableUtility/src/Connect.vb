@@ -1,0 +1,19 @@
+Imports MS.ESP.Templates
+
+Namespace MS.ESP.Cmds.RotaryTableUtility
+
+''' <summary>
+''' The add-in the host loads for this part (--addin MS.ESP.Cmds.RotaryTableUtility.Connect).
+''' </summary>
+<System.Runtime.InteropServices.ComVisible(True)> _
+<System.Runtime.InteropServices.ProgId("MS.ESP.Cmds.RotaryTableUtility.Connect")> _
+Public Class Connect
+    Inherits IConnect
+
+    Protected Overrides Sub CreateCommands()
+        _Commands.Add(New Command(Me, 1))
+    End Sub
+
+End Class
+
+End Namespace

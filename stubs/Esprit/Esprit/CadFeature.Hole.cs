@@ -1,0 +1,20 @@
+// Stand-in for the host API: a CAD feature's hole values (a feature with a diameter is a hole),
+// its position and the pattern it belongs to (saved with its CAD file).
+namespace Esprit
+{
+    public partial class CadFeature
+    {
+        public double Diameter { get; set; }
+
+        public double Depth { get; set; }
+
+        public double X { get; set; }
+
+        public double Y { get; set; }
+
+        public double Z { get; set; }
+
+        /// <summary>The name of the pattern the feature belongs to ("": none).</summary>
+        public string Pattern { get; set; } = "";
+    }
+}

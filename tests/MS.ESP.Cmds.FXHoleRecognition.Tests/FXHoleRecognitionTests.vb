@@ -1,0 +1,67 @@
+Imports System.IO
+Imports Xunit
+
+''' <summary>
+''' FXHoleRecognition run by the host stand-in on documents with one CAD file of hole features.
+''' </summary>
+Public Class FXHoleRecognitionTests
+
+    Private Const ProgId As String = "MS.ESP.Cmds.FXHoleRecognition.Connect"
+    Private Const CommandName As String = "FX Hole Recognition"
+
+    ''' <summary>
+    ''' Runs the command on a document of the unit with a CAD hole feature of each diameter; the
+    ''' saved hole features.
+    ''' </summary>
+    Private Shared Function _Run(ByVal Unit As String, ParamArray Diameters() As Double) As XElement()
+        Dim Input As String = Path.Combine(Path.GetTempPath(), "FXHoles" & Guid.NewGuid().ToString("N") & ".xml")
+        Dim Output As String = Path.ChangeExtension(Input, ".out.xml")
+        Dim Features = Diameters.Select(Function(D) <CadFeature Diameter=<%= D %> Depth="10" X=<%= D %> Y="0" Z="0"/>)
+        Dim Document As XElement = <Document MachiningType="espMill" SystemUnit=<%= Unit %>>
+                                       <CadFiles><CadFile FileName="Part.stp"><CadFeatures><%= Features %></CadFeatures></CadFile></CadFiles>
+                                   </Document>
+        Document.Save(Input)
+        Assert.Equal(0, New EspritHost.Host().Run({"--addin", ProgId, "--open", Input, "--run", CommandName, "--save", Output}))
+        Return XElement.Load(Output).<FeaturePtop>.ToArray()
+    End Function
+
+    Private Shared Function _Thread(ByVal PTop As XElement) As String()
+        Return PTop.<CustomProperties>.<CustomPropertyClass>.Select(Function(P) P.@Name & "=" & P.@Value).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub HolesInTheMillimetreRangeBecomeHoleFeaturesWithTheirThread()
+        Dim Holes As XElement() = _Run("espUnitMilliMeter", 6.8, 120)
+        Assert.Equal({"6.8"}, Holes.Select(Function(H) H.@Diameter).ToArray())
+        Assert.Equal({"ThreadName=M8x1.25", "ThreadSize=8", "ThreadPitch=1.25"}, _Thread(Holes(0)))
+    End Sub
+
+    <Fact>
+    Public Sub InAnInchDocumentTheRangeIsZeroToFourAndUnmappedHolesGetNoThread()
+        Dim Holes As XElement() = _Run("espUnitInch", 0.201, 3.5, 5)
+        Assert.Equal({"0.201", "3.5"}, Holes.Select(Function(H) H.@Diameter).ToArray())
+        Assert.Equal({"ThreadName=1/4-20 UNC", "ThreadSize=0.25", "ThreadPitch=0.05"}, _Thread(Holes(0)))
+        Assert.Empty(_Thread(Holes(1)))
+    End Sub
+
+    <Fact>
+    Public Sub AGroupedCylindricalFaceLimitsRecognitionToItsFeatureAndPattern()
+        Dim Host As New EspritHost.Host()
+        Assert.True(Host.ConnectAddIn(ProgId))
+        Dim Document As Esprit.Document = Host.Application.NewDocument()
+        Dim File As New Esprit.CadFile
+        For Each Pattern As String In {"A", "A", ""}
+            File.CadFeatures.Add(New Esprit.CadFeature With {.Diameter = 5, .Pattern = Pattern})
+        Next
+        Document.CadFiles.Add(File)
+        Dim Face As New EspritSolids.SolidFace
+        Face.SolidSurface.SurfaceType = EspritSolids.SolidSurfaceType.geoSurfaceCylinder
+        CType(File.CadFeatures.Item(1).Faces, EspritSolids.SolidFaces).Add(Face)
+        Document.Group.Add(Face)
+
+        Assert.True(Host.RunCommand(CommandName))
+        Assert.Equal(2, Document.FeaturePtops.Count)
+        Assert.Equal("M6x1", Document.FeaturePtops.Item(2).CustomProperties.Item("ThreadName").Value)
+    End Sub
+
+End Class
