@@ -217,8 +217,8 @@ Public NotInheritable Class Connect
                     End If
                 End With
                 ' cuts is not advanced here. It only advances in the case branches below, so this
-                ' flag lands in the same slot the case is written to.
-                std_Flag(cuts) = 0
+                ' flag lands in the same slot the case is written to; a suppressed operation has none.
+                If o.Suppress <> OK Then std_Flag(cuts) = 0
                 ' SetAdditional still classifies the case for this operation.
                 GoTo SetAdditional
             End If
@@ -607,6 +607,9 @@ SetAdditional:
                         Technology(cuts) = o.Technology
                     End If
                 End With
+                ' Every axis differing at the same origin matches neither case: it stays case 0,
+                ' and its technology is stored all the same.
+                Technology(cuts) = o.Technology
                 ' cuts only advances for unsuppressed operations, so slot k always belongs to the
                 ' k-th unsuppressed operation in document order.
                 cuts = cuts + 1
@@ -721,7 +724,7 @@ SetAdditional:
     ''' Recollects and rewrites only on the first call after count has been reset to 0. Later calls
     ''' only advance count.
     ''' </summary>
-    Private Sub Operations_BeforeClfileOutput(ByVal Operation As Object) 'Sub AFTER FILE IS OPENED BEFORE WC PROCESSING OF TOOLPATH FILE
+    Private Sub Operations_BeforeClfileOutput(ByVal Operation As Object) Handles SomeOps.BeforeClfileOutput 'Sub AFTER FILE IS OPENED BEFORE WC PROCESSING OF TOOLPATH FILE
         'Before clfile is output
         Dim mov As Integer = 0
         If count = 0 Then

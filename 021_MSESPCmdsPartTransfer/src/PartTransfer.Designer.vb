@@ -248,24 +248,24 @@ Partial Class PartTransfer
         Me.PerformLayout()
 
     End Sub
-    Friend WithEvents lblMachineType As System.Windows.Forms.Label
-    Friend WithEvents cboMachineType As System.Windows.Forms.ComboBox
-    Friend WithEvents lblTemplate As System.Windows.Forms.Label
-    Friend WithEvents lstTemplates As System.Windows.Forms.ListBox
-    Friend WithEvents lblParkTool As System.Windows.Forms.Label
-    Friend WithEvents cboParkTool As System.Windows.Forms.ComboBox
-    Friend WithEvents lblBarFeedTool As System.Windows.Forms.Label
-    Friend WithEvents cboBarFeedTool As System.Windows.Forms.ComboBox
-    Friend WithEvents lblCutOffTool As System.Windows.Forms.Label
-    Friend WithEvents cboCutOffTool As System.Windows.Forms.ComboBox
-    Friend WithEvents lblCutOffWidth As System.Windows.Forms.Label
-    Friend WithEvents txtCutOffWidth As System.Windows.Forms.TextBox
-    Friend WithEvents lblCutOffRadius As System.Windows.Forms.Label
-    Friend WithEvents txtCutOffRadius As System.Windows.Forms.TextBox
-    Friend WithEvents lblStartPosition As System.Windows.Forms.Label
-    Friend WithEvents txtStartPosition As System.Windows.Forms.TextBox
-    Friend WithEvents lblStockLength As System.Windows.Forms.Label
-    Friend WithEvents txtStockLength As System.Windows.Forms.TextBox
-    Friend WithEvents cmdAdd As System.Windows.Forms.Button
-    Friend WithEvents cmdClose As System.Windows.Forms.Button
+    Public WithEvents lblMachineType As System.Windows.Forms.Label
+    Public WithEvents cboMachineType As System.Windows.Forms.ComboBox
+    Public WithEvents lblTemplate As System.Windows.Forms.Label
+    Public WithEvents lstTemplates As System.Windows.Forms.ListBox
+    Public WithEvents lblParkTool As System.Windows.Forms.Label
+    Public WithEvents cboParkTool As System.Windows.Forms.ComboBox
+    Public WithEvents lblBarFeedTool As System.Windows.Forms.Label
+    Public WithEvents cboBarFeedTool As System.Windows.Forms.ComboBox
+    Public WithEvents lblCutOffTool As System.Windows.Forms.Label
+    Public WithEvents cboCutOffTool As System.Windows.Forms.ComboBox
+    Public WithEvents lblCutOffWidth As System.Windows.Forms.Label
+    Public WithEvents txtCutOffWidth As System.Windows.Forms.TextBox
+    Public WithEvents lblCutOffRadius As System.Windows.Forms.Label
+    Public WithEvents txtCutOffRadius As System.Windows.Forms.TextBox
+    Public WithEvents lblStartPosition As System.Windows.Forms.Label
+    Public WithEvents txtStartPosition As System.Windows.Forms.TextBox
+    Public WithEvents lblStockLength As System.Windows.Forms.Label
+    Public WithEvents txtStockLength As System.Windows.Forms.TextBox
+    Public WithEvents cmdAdd As System.Windows.Forms.Button
+    Public WithEvents cmdClose As System.Windows.Forms.Button
 End Class

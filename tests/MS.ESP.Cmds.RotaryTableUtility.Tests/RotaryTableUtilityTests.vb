@@ -66,7 +66,7 @@ Public Class RotaryTableUtilityTests
     End Sub
 
     <Fact>
-    Public Sub TheTableIsAddedOnItsAxisAtItsPlaceAndDeletedAgain()
+    Public Sub TheTableIsAddedOnItsAxisAtItsPlaceAndTheFormDeletesIt()
         Dim Document As Esprit.Document = Nothing
         Dim Command As Command = _Command(Document)
         Command.ReadXML(Table)
@@ -85,7 +85,8 @@ Public Class RotaryTableUtilityTests
         Assert.Equal(0, Document.SelectionSets.Count)
         Assert.True(Command.Exists())
 
-        Command.Delete()
+        _WhenFormShows(Sub(Form) Form.cmdDelete.PerformClick())
+        Call New RotaryTableUtility().Initialize(Command)
         Assert.Equal(0, CustomTable.CustomMachineSolids.Count)
         Assert.Equal(0, CustomTable.CustomMachineAxes.Count)
         Assert.False(Command.Exists())

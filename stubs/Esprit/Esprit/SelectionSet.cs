@@ -30,7 +30,7 @@ namespace Esprit
             OnAdd?.Invoke(ref added, new DigitizeInformation());
         }
 
-        public void Add(object item) => Add(item as GraphicObject);
+        public void Add(object item) => ((EspritCollection<GraphicObject>)this).Add(item as GraphicObject);
 
         public override void Remove(object index)
         {
