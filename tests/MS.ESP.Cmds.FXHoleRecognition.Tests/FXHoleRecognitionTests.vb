@@ -21,9 +21,30 @@ Public Class FXHoleRecognitionTests
                                        <CadFiles><CadFile FileName="Part.stp"><CadFeatures><%= Features %></CadFeatures></CadFile></CadFiles>
                                    </Document>
         Document.Save(Input)
-        Assert.Equal(0, New EspritHost.Host().Run({"--addin", ProgId, "--open", Input, "--run", CommandName, "--save", Output}))
+        _RunCommand(Function() New EspritHost.Host().Run({"--addin", ProgId, "--open", Input, "--run", CommandName, "--save", Output}) = 0)
         Return XElement.Load(Output).<FeaturePtop>.ToArray()
     End Function
+
+    ''' <summary>
+    ''' Runs the command; a message box it shows is closed at once and fails the test.
+    ''' </summary>
+    Private Shared Sub _RunCommand(ByVal Run As Func(Of Boolean))
+        Dim Shown As New List(Of String)
+        ' Without a display (Mono) a message box throws instead of waiting, and forms can't be watched.
+        If Environment.GetEnvironmentVariable("DISPLAY") Is Nothing Then Assert.True(Run()) : Return
+        Dim Handler As EventHandler = Sub(sender, e)
+                                          For Each Form As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form)().ToList()
+                                              Shown.Add(Form.Text) : Form.Close()
+                                          Next
+                                      End Sub
+        AddHandler System.Windows.Forms.Application.Idle, Handler
+        Try
+            Assert.True(Run())
+        Finally
+            RemoveHandler System.Windows.Forms.Application.Idle, Handler
+        End Try
+        Assert.Empty(Shown)
+    End Sub
 
     Private Shared Function _Thread(ByVal PTop As XElement) As String()
         Return PTop.<CustomProperties>.<CustomPropertyClass>.Select(Function(P) P.@Name & "=" & P.@Value).ToArray()
@@ -59,7 +80,7 @@ Public Class FXHoleRecognitionTests
         CType(File.CadFeatures.Item(1).Faces, EspritSolids.SolidFaces).Add(Face)
         Document.Group.Add(Face)
 
-        Assert.True(Host.RunCommand(CommandName))
+        _RunCommand(Function() Host.RunCommand(CommandName))
         Assert.Equal(2, Document.FeaturePtops.Count)
         Assert.Equal("M6x1", Document.FeaturePtops.Item(2).CustomProperties.Item("ThreadName").Value)
     End Sub
