@@ -1,5 +1,6 @@
 Imports System.IO
 Imports System.Reflection
+Imports Microsoft.Win32
 
 ''' <summary>
 ''' Folders of the host installation that add-ins use. The install folder is the parent of the
@@ -12,6 +13,12 @@ Public Class EspritAddInUtilities
   Private Const AddInsFolderName As String = "AddIns"
 
   Private Const DataFolderName As String = "Data"
+
+  Private Const UserFolderName As String = "USER"
+
+  Private Const TechnologyFolderName As String = "Technology"
+
+  Private Shared ReadOnly HostKeyNames() As String = {"Software\Wow6432Node\D.P.Technology\esprit", "Software\D.P.Technology\esprit"}
 
 #End Region
 
@@ -27,6 +34,17 @@ Public Class EspritAddInUtilities
     Return Directory.Exists(returnDataFolder)
   End Function
 
+  ''' <summary>
+  ''' Sets returnFolder to the sub-folder of the user's technology folder,
+  ''' &lt;host folder&gt;\USER\Technology\&lt;subFolderName&gt;, and returns whether that folder exists. The
+  ''' host folder is the host's registry value CurrentPath (the install folder when it is not
+  ''' set). The path is set either way, so a missing folder can be reported.
+  ''' </summary>
+  Public Shared Function HasUserTechnologySubFolder(ByVal subFolderName As String, ByRef returnFolder As String) As Boolean
+    returnFolder = Path.Combine(GetHostPath(), UserFolderName, TechnologyFolderName, subFolderName)
+    Return Directory.Exists(returnFolder)
+  End Function
+
 #End Region
 
 #Region " Private Methods"
@@ -40,6 +58,21 @@ Public Class EspritAddInUtilities
     Dim programFolder As String = Path.GetDirectoryName(programAssembly.Location)
     Dim installFolder As DirectoryInfo = Directory.GetParent(programFolder)
     Return If(installFolder IsNot Nothing, installFolder.FullName, programFolder)
+  End Function
+
+  ''' <summary>
+  ''' The registry value CurrentPath under HKLM Software\[Wow6432Node\]D.P.Technology\esprit, or
+  ''' the install folder when it is not set.
+  ''' </summary>
+  Private Shared Function GetHostPath() As String
+    For Each keyName As String In HostKeyNames
+      Using key As RegistryKey = Registry.LocalMachine.OpenSubKey(keyName)
+        If key Is Nothing Then Continue For
+        Dim value As Object = key.GetValue("CurrentPath")
+        If value IsNot Nothing AndAlso CStr(value) <> "" Then Return CStr(value)
+      End Using
+    Next
+    Return GetInstallPath()
   End Function
 
 #End Region
