@@ -11,7 +11,19 @@ namespace CallaNia.EspritZaldaNoAddIns.NT1000FileVersionUpdater {
     internal sealed class ApplicationManager {
         [AccessedThroughProperty("espritApplication")]
         private static Application _espritApplication;
-        internal static Application espritApplication { get => _espritApplication;}
+        internal static Application espritApplication { get => _espritApplication;
+            // Moves the BeforeCommandRun handler from the old application to the new one.
+            [MethodImpl(MethodImplOptions.Synchronized)]
+            set {
+                if (_espritApplication != null) {
+                    _espritApplication.BeforeCommandRun -= Application_BeforeCommandRun;
+                }
+                _espritApplication = value;
+                if (_espritApplication != null) {
+                    _espritApplication.BeforeCommandRun += Application_BeforeCommandRun;
+                }
+            }
+        }
 
         private static void Application_BeforeCommandRun(int nCmdId, int nAuxId, ref bool bOverride) {
 
