@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Shared helpers that set and copy the display attributes (colour, line type, line weight and
-''' layer) of ESPRIT objects. AttributesUtilities builds its default attributes on them.
+''' layer) of host objects. AttributesUtilities builds its default attributes on them.
 ''' </summary>
 Public Class AttributesUtilitiesBase
 

@@ -9,8 +9,8 @@ Public Class PathNameUtilities
 
   ''' <summary>
   ''' A path name that no file or folder uses comes back unchanged; otherwise numbers from 1 up
-  ''' are put before the extension until a free name is found: "C:\Parts\ESPRIT" gives
-  ''' "C:\Parts\ESPRIT1", "Part.esp" gives "Part1.esp".
+  ''' are put before the extension until a free name is found: "C:\Parts\Part" gives
+  ''' "C:\Parts\Part1", "Part.esp" gives "Part1.esp".
   ''' </summary>
   Public Shared Function GetUniqueFileName(ByVal pathName As String) As String
     If Not PathExists(pathName) Then Return pathName

@@ -12,8 +12,8 @@ namespace Esprit
         /// <summary>The main window's title: the program name and the document's name in brackets.</summary>
         public string Caption => "CAM - [" + (Document?.Name ?? "") + "]";
 
-        /// <summary>Every option is licensed in the stand-in.</summary>
-        public bool OptionLicensed(int Option) => true;
+        /// <summary>The host's licence check: the stand-in licenses no option.</summary>
+        public bool OptionLicensed(int Option) => false;
 
         public bool CommandProcessingState { get; set; }
         public bool Processing { get; set; }
