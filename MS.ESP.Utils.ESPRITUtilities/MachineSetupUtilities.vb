@@ -49,10 +49,7 @@ Public Module MachineSetupUtilities
     ''' </summary>
     Public Function IsSubSpindleExisting(ByVal Document As Esprit.Document) As Boolean
         If Document Is Nothing OrElse Document.LatheMachineSetup Is Nothing Then Return False
-        For Each Spindle As Esprit.Spindle In Document.LatheMachineSetup.Spindles
-            If Spindle.Type = espSpindleType.espSubSpindle Then Return True
-        Next
-        Return False
+        Return CallaNia.AnnexLibraries.EspritAnnex.MachineSetupUtilities.HasSubSpindle(Document.LatheMachineSetup.Spindles, 0)
     End Function
 
     Private Function _IsLathe(ByVal Document As Esprit.Document) As Boolean
