@@ -1,23 +1,15 @@
 ''' <summary>
-''' The host's main window as the owner of a form (Form.Show(owner)).
+''' The host's main window as the owner of a form (Form.Show(owner)): 024's WindowWrapper.
 ''' </summary>
 Public Class ESPRITWindow
-    Implements System.Windows.Forms.IWin32Window
-
-    Private _Handle As IntPtr
+    Inherits CallaNia.AnnexLibraries.UtilityAnnex.FormUtilities.WindowWrapper
 
     Public Sub New(ByVal Handle As Integer)
-        _Handle = New IntPtr(Handle)
+        MyBase.New(New IntPtr(Handle))
     End Sub
 
     Public Sub New(ByVal Handle As IntPtr)
-        _Handle = Handle
+        MyBase.New(Handle)
     End Sub
-
-    Public ReadOnly Property Handle() As IntPtr Implements System.Windows.Forms.IWin32Window.Handle
-        Get
-            Return _Handle
-        End Get
-    End Property
 
 End Class

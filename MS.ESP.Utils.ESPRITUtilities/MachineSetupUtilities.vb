@@ -23,10 +23,7 @@ Public Module MachineSetupUtilities
         Else
             Properties = Document.MillMachineSetup.CustomProperties
         End If
-        For Each Item As EspritProperties.CustomProperty In Properties
-            If String.Equals(Item.Name, ZaldaNoPropertiesName, StringComparison.OrdinalIgnoreCase) Then Return True
-        Next
-        Return False
+        Return CallaNia.AnnexLibraries.EspritAnnex.CustomPropertyUtilities.HasCustomProperty(Properties, ZaldaNoPropertiesName)
     End Function
 
     ''' <summary>
