@@ -2,8 +2,8 @@ Imports System.Globalization
 
 ''' <summary>
 ''' Reads nodes, attributes and inner texts. The last argument, IsNullAllowed, says whether a missing
-''' node or attribute is allowed: True leaves the result Nothing (or the value as it was), False
-''' throws.
+''' node or attribute is allowed: True leaves the result Nothing (or the value as it was; a Double
+''' read by GetInnerText reads as 0), False throws.
 ''' </summary>
 Public Class XMLReadUtilities
 
@@ -61,6 +61,7 @@ Public Class XMLReadUtilities
     Public Shared Sub GetInnerText(ByVal Node As XmlNode, ByVal XPath As String, ByRef Value As Double, Optional ByVal IsNullAllowed As Boolean = False)
         Dim Found As XmlNode = Nothing
         GetSingleNode(Node, XPath, Found, IsNullAllowed)
+        Value = 0
         If Found IsNot Nothing Then Value = _ToDouble(Found.InnerText)
     End Sub
 

@@ -13,6 +13,18 @@ Public Class MachineTests
         Return New Esprit.Application().OpenDocument(Path.Combine(_Folder, "examples", "Lathe.xml"))
     End Function
 
+    ''' <summary>
+    ''' The example side-car gives a Main shift only: a missing shift is no offset.
+    ''' </summary>
+    <Fact>
+    Public Sub AddModel_SideCarWithoutSubShift_GivesNoSub()
+        Dim Station As IStation = IMachine.Create(OpenLathe()).Heads(1).Stations(3)
+
+        Station.AddModel(Path.Combine(_Folder, "examples", "holder.stl"))
+
+        Assert.Equal({"Main"}, Station.ToolAttachPositions.Keys)
+    End Sub
+
     <Fact>
     Public Sub Create_FindsHeadsStationsAndTools_AndWriteStoresStationModel()
         Dim Document As Esprit.Document = OpenLathe()
