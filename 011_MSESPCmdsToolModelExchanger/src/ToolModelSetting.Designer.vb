@@ -30,6 +30,8 @@ Partial Class ToolModelSetting
         Me.ButtonRemoveModel = New System.Windows.Forms.Button()
         Me.ButtonOK = New System.Windows.Forms.Button()
         Me.ButtonCancel = New System.Windows.Forms.Button()
+        Me.LabelAttachPosition = New System.Windows.Forms.Label()
+        Me.ComboAttachPosition = New System.Windows.Forms.ComboBox()
         Me.SuspendLayout()
         '
         'TreeMachine
@@ -80,9 +82,26 @@ Partial Class ToolModelSetting
         Me.ButtonRemoveModel.TabIndex = 5
         Me.ButtonRemoveModel.UseVisualStyleBackColor = True
         '
+        'LabelAttachPosition
+        '
+        Me.LabelAttachPosition.AutoSize = True
+        Me.LabelAttachPosition.Location = New System.Drawing.Point(12, 366)
+        Me.LabelAttachPosition.Name = "LabelAttachPosition"
+        Me.LabelAttachPosition.Size = New System.Drawing.Size(100, 13)
+        Me.LabelAttachPosition.TabIndex = 8
+        '
+        'ComboAttachPosition
+        '
+        Me.ComboAttachPosition.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.ComboAttachPosition.Enabled = False
+        Me.ComboAttachPosition.Location = New System.Drawing.Point(12, 384)
+        Me.ComboAttachPosition.Name = "ComboAttachPosition"
+        Me.ComboAttachPosition.Size = New System.Drawing.Size(166, 21)
+        Me.ComboAttachPosition.TabIndex = 9
+        '
         'ButtonOK
         '
-        Me.ButtonOK.Location = New System.Drawing.Point(206, 368)
+        Me.ButtonOK.Location = New System.Drawing.Point(206, 418)
         Me.ButtonOK.Name = "ButtonOK"
         Me.ButtonOK.Size = New System.Drawing.Size(80, 23)
         Me.ButtonOK.TabIndex = 6
@@ -91,7 +110,7 @@ Partial Class ToolModelSetting
         'ButtonCancel
         '
         Me.ButtonCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
-        Me.ButtonCancel.Location = New System.Drawing.Point(292, 368)
+        Me.ButtonCancel.Location = New System.Drawing.Point(292, 418)
         Me.ButtonCancel.Name = "ButtonCancel"
         Me.ButtonCancel.Size = New System.Drawing.Size(80, 23)
         Me.ButtonCancel.TabIndex = 7
@@ -103,13 +122,15 @@ Partial Class ToolModelSetting
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.CancelButton = Me.ButtonCancel
-        Me.ClientSize = New System.Drawing.Size(384, 403)
+        Me.ClientSize = New System.Drawing.Size(384, 453)
         Me.Controls.Add(Me.TreeMachine)
         Me.Controls.Add(Me.LabelModel)
         Me.Controls.Add(Me.TextModelPath)
         Me.Controls.Add(Me.ButtonBrowse)
         Me.Controls.Add(Me.ButtonAddModel)
         Me.Controls.Add(Me.ButtonRemoveModel)
+        Me.Controls.Add(Me.LabelAttachPosition)
+        Me.Controls.Add(Me.ComboAttachPosition)
         Me.Controls.Add(Me.ButtonOK)
         Me.Controls.Add(Me.ButtonCancel)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
@@ -130,4 +151,6 @@ Partial Class ToolModelSetting
     Friend WithEvents ButtonRemoveModel As System.Windows.Forms.Button
     Friend WithEvents ButtonOK As System.Windows.Forms.Button
     Friend WithEvents ButtonCancel As System.Windows.Forms.Button
+    Friend WithEvents LabelAttachPosition As System.Windows.Forms.Label
+    Friend WithEvents ComboAttachPosition As System.Windows.Forms.ComboBox
 End Class

@@ -4,9 +4,11 @@ Imports MS.ESP.Utils.ExMachineDefinition
 
 ''' <summary>
 ''' The tool model settings dialog. It lists the machine's heads, their stations with each
-''' station's holder model, and the tools in them. The selected station's holder model can be
-''' replaced by an STL file (its side-car XML beside it gives the position and tool attach
-''' positions) or removed; OK writes the machine back into the document.
+''' station's holder model, and the tools in them with their components. The selected station's
+''' holder model can be replaced by an STL file (its side-car XML beside it gives the position and
+''' tool attach positions) or removed; so can the selected tool's holder, and the tool's attach
+''' position is chosen from its station's. OK writes the machine back into the document and the
+''' USER folder.
 ''' </summary>
 Public Class ToolModelSetting
 
@@ -24,6 +26,7 @@ Public Class ToolModelSetting
         LabelModel.Text = My.Resources.TXT_TOOLMODELEXCHANGER_MODEL
         ButtonAddModel.Text = My.Resources.TXT_TOOLMODELEXCHANGER_ADD
         ButtonRemoveModel.Text = My.Resources.TXT_TOOLMODELEXCHANGER_REMOVE
+        LabelAttachPosition.Text = My.Resources.TXT_TOOLMODELEXCHANGER_ATTACHPOSITION
         ButtonOK.Text = My.Resources.TXT_TOOLMODELEXCHANGER_OK
         ButtonCancel.Text = My.Resources.TXT_TOOLMODELEXCHANGER_CANCEL
 
@@ -41,7 +44,9 @@ Public Class ToolModelSetting
                 Dim StationNode As TreeNode = HeadNode.Nodes.Add(_GetStationText(Station))
                 StationNode.Tag = Station
                 For Each Tool As ITool In Station.Tools.Values
-                    StationNode.Nodes.Add(Tool.ToolID).Tag = Tool
+                    Dim ToolNode As TreeNode = StationNode.Nodes.Add(Tool.ToolID)
+                    ToolNode.Tag = Tool
+                    _FillToolNode(ToolNode)
                 Next
             Next
         Next
@@ -55,17 +60,45 @@ Public Class ToolModelSetting
         Return My.Resources.TXT_TOOLMODELEXCHANGER_STATION & " " & Station.StationID.ToString & " " & Station.Name & ": " & ModelName
     End Function
 
+    Private Sub _FillToolNode(ByVal ToolNode As TreeNode)
+        ToolNode.Nodes.Clear()
+        For Each Component As IToolComponent In CType(ToolNode.Tag, ITool).ToolComponents
+            ToolNode.Nodes.Add(Component.Name).Tag = Component
+        Next
+        ToolNode.Expand()
+    End Sub
+
     ''' <summary>
-    ''' The node of the selected station, or of the station of the selected tool; Nothing when a
-    ''' head or nothing is selected.
+    ''' The node of the selected station or tool, or of the tool of the selected component;
+    ''' Nothing when a head or nothing is selected.
     ''' </summary>
-    Private Function _GetSelectedStationNode() As TreeNode
+    Private Function _GetSelectedNode() As TreeNode
         Dim Node As TreeNode = TreeMachine.SelectedNode
         If Node Is Nothing Then Return Nothing
-        If TypeOf Node.Tag Is ITool Then Node = Node.Parent
-        If TypeOf Node.Tag Is IStation Then Return Node
+        If TypeOf Node.Tag Is IToolComponent Then Node = Node.Parent
+        If TypeOf Node.Tag Is IStation OrElse TypeOf Node.Tag Is ITool Then Return Node
         Return Nothing
     End Function
+
+    ''' <summary>
+    ''' A selected tool offers its station's tool attach positions ("" is the station's origin).
+    ''' </summary>
+    Private Sub TreeMachine_AfterSelect(ByVal sender As Object, ByVal e As TreeViewEventArgs) Handles TreeMachine.AfterSelect
+        ComboAttachPosition.Items.Clear()
+        ComboAttachPosition.Enabled = TypeOf e.Node.Tag Is ITool
+        If Not ComboAttachPosition.Enabled Then Exit Sub
+        ComboAttachPosition.Items.Add("")
+        For Each Name As String In CType(e.Node.Parent.Tag, IStation).ToolAttachPositions.Keys
+            ComboAttachPosition.Items.Add(Name)
+        Next
+        ComboAttachPosition.SelectedItem = CType(e.Node.Tag, ITool).ToolAttachPositionName
+    End Sub
+
+    Private Sub ComboAttachPosition_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ComboAttachPosition.SelectedIndexChanged
+        Dim Node As TreeNode = TreeMachine.SelectedNode
+        If Node Is Nothing OrElse ComboAttachPosition.SelectedIndex < 0 OrElse Not TypeOf Node.Tag Is ITool Then Exit Sub
+        CType(Node.Tag, ITool).ToolAttachPositionName = CStr(ComboAttachPosition.SelectedItem)
+    End Sub
 
     Private Sub ButtonBrowse_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ButtonBrowse.Click
         Using Dialog As New OpenFileDialog
@@ -75,27 +108,54 @@ Public Class ToolModelSetting
     End Sub
 
     ''' <summary>
-    ''' A model that cannot be read leaves the station without a model and says why.
+    ''' A model that cannot be read leaves the station without a model and says why; a tool
+    ''' keeps its components then.
     ''' </summary>
     Private Sub ButtonAddModel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ButtonAddModel.Click
-        Dim Node As TreeNode = _GetSelectedStationNode()
+        Dim Node As TreeNode = _GetSelectedNode()
         If Node Is Nothing OrElse TextModelPath.Text = "" Then Exit Sub
-        Dim Station As IStation = CType(Node.Tag, IStation)
         Try
-            Station.AddModel(TextModelPath.Text)
-            Station.UpdateToolAttachedPoints()
+            If TypeOf Node.Tag Is ITool Then
+                _AddToolHolder(CType(Node.Tag, ITool))
+            Else
+                CType(Node.Tag, IStation).AddModel(TextModelPath.Text)
+                CType(Node.Tag, IStation).UpdateToolAttachedPoints()
+            End If
         Catch ex As Exception
             MessageBox.Show(ex.Message, Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Try
-        Node.Text = _GetStationText(Station)
+        _UpdateNode(Node)
+    End Sub
+
+    ''' <summary>
+    ''' The tool's components become a holder from the STL and, where the tool length asks for
+    ''' one, the offset from the holder to the tool tip.
+    ''' </summary>
+    Private Sub _AddToolHolder(ByVal Tool As ITool)
+        Dim Holder As New ToolHolder(_Command.Machine, Tool, TextModelPath.Text)
+        Dim Offset As New ToolOffset(_Command.Machine, Tool)
+        Tool.ToolComponents.Clear()
+        Tool.ToolComponents.Add(Holder)
+        If Offset.NextAttachPosition.Z <> 0 Then Tool.ToolComponents.Add(Offset)
     End Sub
 
     Private Sub ButtonRemoveModel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ButtonRemoveModel.Click
-        Dim Node As TreeNode = _GetSelectedStationNode()
+        Dim Node As TreeNode = _GetSelectedNode()
         If Node Is Nothing Then Exit Sub
-        Dim Station As IStation = CType(Node.Tag, IStation)
-        Station.DeleteModel()
-        Node.Text = _GetStationText(Station)
+        If TypeOf Node.Tag Is ITool Then
+            CType(Node.Tag, ITool).ToolComponents.Clear()
+        Else
+            CType(Node.Tag, IStation).DeleteModel()
+        End If
+        _UpdateNode(Node)
+    End Sub
+
+    Private Sub _UpdateNode(ByVal Node As TreeNode)
+        If TypeOf Node.Tag Is ITool Then
+            _FillToolNode(Node)
+        Else
+            Node.Text = _GetStationText(CType(Node.Tag, IStation))
+        End If
     End Sub
 
     Private Sub ButtonOK_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ButtonOK.Click

@@ -80,6 +80,41 @@ Public Class ToolModelExchangerTests
         Assert.Equal(3, Solids.Item(1).Station.StationID)
     End Sub
 
+    ''' <summary>
+    ''' Station 2 gets the example holder (its side-car gives the attach position Main), then its
+    ''' tool Drill-10 (length 75) sits on Main and gets the holder and its offset; simulate
+    ''' places the holder 75 above the tip.
+    ''' </summary>
+    <Fact>
+    Public Sub Form_GivesToolAHolder_AndSimulatePlacesIt()
+        Dim Application As Esprit.Application = _OpenLathe(False)
+        Dim Connect As New Connect
+        Connect.OnConnection(Application, Extensibility.ext_ConnectMode.ext_cm_AfterStartup, Connect, Nothing)
+        Application.OpenDocument(_Lathe)
+        Dim Output As String = Path.Combine(_Folder, "simulate-form.txt")
+
+        Using Form As New ToolModelSetting
+            Form.Initialize(CType(Connect.Commands(0), Command))
+            Form.Show()
+            Dim Tree As TreeView = CType(Form.Controls("TreeMachine"), TreeView)
+            Dim Add As Button = CType(Form.Controls("ButtonAddModel"), Button)
+            Form.Controls("TextModelPath").Text = _Stl
+            Tree.SelectedNode = Tree.Nodes(0).Nodes(1)
+            Add.PerformClick()
+            Dim ToolNode As TreeNode = Tree.Nodes(0).Nodes(1).Nodes(0)
+            Tree.SelectedNode = ToolNode
+            CType(Form.Controls("ComboAttachPosition"), ComboBox).SelectedItem = "Main"
+            Add.PerformClick()
+            Assert.Equal({"holder", "Offset"}, ToolNode.Nodes.Cast(Of TreeNode).Select(Function(Node) Node.Text))
+            CType(Form.Controls("ButtonOK"), Button).PerformClick()
+        End Using
+        Assert.Equal("Main", IMachine.Create(Application.Document).GetTool("Drill-10").ToolAttachPositionName)
+
+        Assert.Equal(0, New EspritHost.Host().Run({"--addin", _ProgId, "--open", _Lathe, "--simulate", Output}))
+        Dim Lines As String() = File.ReadAllLines(Output)
+        Assert.EndsWith(".stl at 0, 0, 75", Lines(Array.IndexOf(Lines, "Drill-10: 1 holder(s)") + 1))
+    End Sub
+
     <Fact>
     Public Sub SimDataExport_WritesEachTool()
         Dim Application As Esprit.Application = _OpenLathe(True)

@@ -65,7 +65,7 @@ Namespace My.Resources
         End Property
 
         '''<summary>
-        '''  Looks up a localized string similar to Sets the holder models of the turret stations..
+        '''  Looks up a localized string similar to Sets the holder models of the turret stations and their tools..
         '''</summary>
         Friend ReadOnly Property TXT_TOOLMODELEXCHANGER_HELPSTRING() As String
             Get
@@ -124,6 +124,15 @@ Namespace My.Resources
         Friend ReadOnly Property TXT_TOOLMODELEXCHANGER_REMOVE() As String
             Get
                 Return ResourceManager.GetString("TXT_TOOLMODELEXCHANGER_REMOVE", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string similar to Tool attach position.
+        '''</summary>
+        Friend ReadOnly Property TXT_TOOLMODELEXCHANGER_ATTACHPOSITION() As String
+            Get
+                Return ResourceManager.GetString("TXT_TOOLMODELEXCHANGER_ATTACHPOSITION", resourceCulture)
             End Get
         End Property
 
