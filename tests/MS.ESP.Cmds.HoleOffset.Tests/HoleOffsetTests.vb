@@ -58,6 +58,22 @@ Public Class HoleOffsetTests
     End Sub
 
     <Fact>
+    Public Sub MovesTheHoleThatFXHoleRecognitionMadeInTheSameSession()
+        Dim Input As String = Path.Combine(Path.GetTempPath(), "HoleOffsetFX" & Guid.NewGuid().ToString("N") & ".xml")
+        Dim Output As String = Path.ChangeExtension(Input, ".out.xml")
+        Dim Document As XElement = _
+            <Document MachiningType="espMill" SystemUnit="espUnitMilliMeter">
+                <Line Key="1" X="0" Y="-5" Z="7.5" Ux="1" Uy="0" Uz="0"/>
+                <CadFiles><CadFile FileName="Plate.stp"><CadFeatures><CadFeature Diameter="6.8" Depth="15" X="10" Y="10" Z="0"/></CadFeatures></CadFile></CadFiles>
+            </Document>
+        Document.Save(Input)
+        ' Recognition adds the plane of the hole's axis (Key 2), then the hole feature (Key 3).
+        Assert.Equal(0, New EspritHost.Host().Run({"--addin", "MS.ESP.Cmds.FXHoleRecognition.Connect", "--addin", ProgId, "--open", Input,
+                                                   "--run", "FX Hole Recognition", "--pick", "3", "--pick", "1", "--run", CommandName, "--save", Output}))
+        Assert.Equal({7.5}, _PointsZ(XElement.Load(Output)))
+    End Sub
+
+    <Fact>
     Public Sub NoOffsetDistanceWithoutAPlane()
         Dim Application As New Esprit.Application
         Dim Document As Esprit.Document = Application.NewDocument()
