@@ -92,6 +92,47 @@ Public Class RotaryTableUtilityTests
         Assert.False(Command.Exists())
     End Sub
 
+    ''' <summary>
+    ''' The numbers of a text of numbers separated by spaces, or of an STL file's corners.
+    ''' </summary>
+    Private Shared Function _Numbers(ByVal Text As String) As Double()
+        Return Text.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries).Select(Function(S) Double.Parse(S, Globalization.CultureInfo.InvariantCulture)).ToArray()
+    End Function
+
+    Private Shared Function _Corners(ByVal StlFile As String) As Double()
+        Return _Numbers(String.Join(" ", File.ReadLines(StlFile).Select(Function(L) L.Trim()).Where(Function(L) L.StartsWith("vertex ")).Select(Function(L) L.Substring(7))))
+    End Function
+
+    <Fact>
+    Public Sub TheSolidsAreSavedWithTheirTrianglesMovedToTheTableOnTheirAxis()
+        Dim Saved As String = Path.Combine(Path.GetTempPath(), "RotaryTable" & Guid.NewGuid().ToString("N") & ".xml")
+        Dim Deleted As String = Path.ChangeExtension(Saved, ".deleted.xml")
+        Dim Names As String() = {"Chuck", "Faceplate"}
+        Dim Written As Double()() = Nothing
+        _WhenFormShows(Sub(Form)
+                           Form.txtFile.Text = Table
+                           Form.cmdAddRotaryTable.PerformClick()
+                           ' The STL files are read while the document is open: its close removes their folder.
+                           Written = Names.Select(Function(N) _Corners(Directory.GetFiles(Path.Combine(Path.GetTempPath(), "Rotary Tables"), N & "_*.stl").Single())).ToArray()
+                           Form.cmdClose.PerformClick()
+                       End Sub)
+        Assert.Equal(0, New EspritHost.Host().Run({"--addin", "MS.ESP.Cmds.RotaryTableUtility.Connect", "--open", Path.Combine(EspritHost.Host.ProgramFolder, "RotaryTableMill.xml"),
+                                                   "--run", "Rotary Table Utility", "--save", Saved}))
+
+        ' The table stands at X -250, Z 100.
+        Dim Moved As Double()() = Names.Select(Function(N) _Corners(Path.Combine(DataFolder, N & ".stl")).Select(Function(V, I) V + {-250.0, 0.0, 100.0}(I Mod 3)).ToArray()).ToArray()
+        Assert.Equal(Moved, Written)
+        Dim Solids = XElement.Load(Saved).<MillMachineSetup>.<CustomTableDefinition>.<CustomMachineSolids>.<CustomMachineSolid>
+        Assert.Equal(Moved, Solids.Select(Function(S) _Numbers(S.@Triangles)).ToArray())
+
+        ' A second session on the saved document deletes the table: its solids and the axis that carried them.
+        _WhenFormShows(Sub(Form) Form.cmdDelete.PerformClick())
+        Assert.Equal(0, New EspritHost.Host().Run({"--addin", "MS.ESP.Cmds.RotaryTableUtility.Connect", "--open", Saved, "--run", "Rotary Table Utility", "--save", Deleted}))
+        Dim CustomTable = XElement.Load(Deleted).<MillMachineSetup>.<CustomTableDefinition>
+        Assert.Empty(CustomTable.<CustomMachineSolids>.<CustomMachineSolid>)
+        Assert.Empty(CustomTable.<CustomMachineAxes>.<CustomMachineAxis>)
+    End Sub
+
     <Fact>
     Public Sub AMissingFileIsReportedAndReadsNothing()
         Dim Document As Esprit.Document = Nothing

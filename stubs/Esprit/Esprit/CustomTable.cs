@@ -4,6 +4,8 @@ namespace Esprit
 {
     public partial class CustomTable
     {
+        public CustomTable() { CustomMachineSolids.Axes = CustomMachineAxes; }
+
         public CustomMachineAxes CustomMachineAxes { get; } = new CustomMachineAxes();
 
         public CustomMachineSolids CustomMachineSolids { get; } = new CustomMachineSolids();

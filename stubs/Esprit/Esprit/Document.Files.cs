@@ -19,22 +19,28 @@ namespace Esprit
         public EspritCollection<CadFile> CadFiles => _cadFiles;
 
         /// <summary>Merges a file: the stand-in's own document file brings its objects, any file counts as a CAD file.
-        /// A solid model file (any file but an .xml document) becomes a solid of the document.</summary>
+        /// A solid model file (any file but an .xml document) becomes a solid of the document; an .stl
+        /// file (ASCII) gives it the file's triangles.</summary>
         public void MergeFile(string FileName)
         {
             if (!System.IO.File.Exists(FileName)) throw new System.IO.FileNotFoundException(FileName);
             _cadFiles.Add(new CadFile { FileName = FileName });
             if (!string.Equals(System.IO.Path.GetExtension(FileName), ".xml", System.StringComparison.OrdinalIgnoreCase))
-                GraphicsCollection.Add(new Solid());
+            {
+                var solid = new Solid();
+                if (string.Equals(System.IO.Path.GetExtension(FileName), ".stl", System.StringComparison.OrdinalIgnoreCase))
+                    solid.Corners.AddRange(StlFile.Read(FileName));
+                GraphicsCollection.Add(solid);
+            }
         }
 
         /// <summary>Writes the document to another file; the document keeps its own file name. An .stl
-        /// file takes the selection group's objects as an ASCII STL (the stand-in has no facets to write).</summary>
+        /// file takes the triangles of the selection group's solids as an ASCII STL.</summary>
         public void SaveCopyAs(string FileName)
         {
             if (string.Equals(System.IO.Path.GetExtension(FileName), ".stl", System.StringComparison.OrdinalIgnoreCase))
             {
-                System.IO.File.WriteAllText(FileName, "solid " + Name + "\nendsolid " + Name + "\n");
+                StlFile.Write(FileName, Name, Group.OfType<Solid>().SelectMany(s => s.Corners).ToList());
                 return;
             }
             string own = this.FileName;

@@ -1,5 +1,6 @@
 // Stand-in for the host API: a selection set's document and the moves it applies to its items.
-// The moves act on the points of the set (real arithmetic); other objects stay where they are.
+// The moves act on the points of the set (real arithmetic), a translate also on its solids'
+// triangles; other objects stay where they are.
 using System;
 using System.Linq;
 using EspritConstants;
@@ -24,6 +25,7 @@ namespace Esprit
         public void Translate(double dx, double dy, double dz, int copies = 0)
         {
             Move(copies, (p, n) => new[] { p[0] + n * dx, p[1] + n * dy, p[2] + n * dz });
+            if (copies <= 0) foreach (var solid in _items.OfType<Solid>()) solid.Translate(dx, dy, dz);
         }
 
         /// <summary>Maps the points from the plane's coordinates to global ones, or the other way.</summary>

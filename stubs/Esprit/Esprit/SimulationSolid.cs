@@ -12,10 +12,10 @@ namespace Esprit
         /// <summary>The document object it was made from.</summary>
         public object GraphicObject { get; set; }
 
-        /// <summary>Writes the solid as an ASCII STL file; the stand-in has no facets to write.</summary>
+        /// <summary>Writes the triangles of the solid it was made from as an ASCII STL file (also when Binary is asked).</summary>
         public void SaveToStlFile(string FileName, bool Binary = false)
         {
-            System.IO.File.WriteAllText(FileName, "solid " + Name + "\nendsolid " + Name + "\n");
+            StlFile.Write(FileName, Name, (GraphicObject as Solid)?.Corners ?? new System.Collections.Generic.List<double>());
         }
     }
 }

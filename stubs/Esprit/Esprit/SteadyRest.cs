@@ -6,6 +6,8 @@ namespace Esprit
 {
     public partial class SteadyRest
     {
+        public SteadyRest() { CustomMachineSolids.Axes = CustomMachineAxes; }
+
         public int Number { get; set; }
         public espSteadyRestType Type { get; set; }
         public string Name { get; set; } = "";

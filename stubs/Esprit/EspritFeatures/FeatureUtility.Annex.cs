@@ -7,7 +7,22 @@ namespace EspritFeatures
 {
     public partial class FeatureUtility
     {
-        public espClockDirection Direction(object Feature) => espClockDirection.espCounterClockwise;
+        /// <summary>Counter-clockwise when the area the elements enclose in the XY plane is positive (points along each element, shoelace sum).</summary>
+        public espClockDirection Direction(object Feature)
+        {
+            var points = new List<EspritGeometryBase.IComPoint>();
+            if (Feature is ComFeature f)
+                foreach (var e in f.Elements)
+                    if (e.ElementObject is EspritGeometryBase.ComGeoBounded b)
+                        for (int i = 0; i < 16; i++) points.Add(b.PointAlong(b.Length * i / 16));
+            double area = 0;
+            for (int i = 0; i < points.Count; i++)
+            {
+                var p = points[i]; var q = points[(i + 1) % points.Count];
+                area += p.X * q.Y - q.X * p.Y;
+            }
+            return area < 0 ? espClockDirection.espClockwise : espClockDirection.espCounterClockwise;
+        }
 
         public double Length(object Feature) { double sum = 0; if (Feature is ComFeature f) foreach (var e in f.Elements) if (e.ElementObject is EspritGeometryBase.IComCurve c) sum += c.Length; return sum; }
 
