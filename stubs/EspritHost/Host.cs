@@ -2,16 +2,21 @@
 // registry value CurrentPath (the host's install folder, here the folder of this program) that the
 // add-ins read, creates the host API stand-in's application, creates each add-in named with
 // --addin by its ProgId (or full class name) from the assemblies beside it and connects it, then
-// works through the other options in order, and on exit closes the document, raises BeforeQuit
+// works through the other options in order, and on exit raises BeforeQuit, closes the document
 // and disconnects the add-ins.
 //
-//   EspritHost.exe --addin PROGID [--addin PROGID ...] [--open FILE] [--pick KEY ...]
-//                  [--run NAME] [--edit KEY] [--post FILE] [--simulate FILE]
+//   EspritHost.exe --addin PROGID [--addin PROGID ...] [--open FILE] [--select KEY ...]
+//                  [--pick KEY ...] [--run NAME] [--edit KEY] [--post FILE] [--simulate FILE]
 //                  [--rename-tool OLD=NEW] [--delete-tool ID] [--save FILE]
 //
-//   --open FILE  opens the stand-in's XML document (AfterDocumentOpen; AfterTemplateOpen for .est)
+//   --open FILE  opens the stand-in's XML document (BeforeCommandRun when a document is open, then
+//                AfterDocumentOpen; AfterTemplateOpen for .est)
+//   --select KEY the user selects the object with Key KEY (or the CAD feature face with it): it is
+//                added to the document's group
 //   --pick KEY   queues what the user picks when a command asks (an object's Key)
-//   --run NAME   runs the add-in command registered under NAME (a disabled command is not run)
+//   --run NAME   runs the add-in command registered under NAME (a disabled command is not run);
+//                while a window that the command opened is still open, the host runs the window
+//                message loop, and goes on when it is closed
 //   --edit KEY   the user opens the technology editor on the operation with Key KEY, or else on
 //                the tool with ID KEY (TechnologyUtility.OnEdit)
 //   --post FILE  CL output of every operation to FILE (BeforeCommandRun, then BeforeClfileOutput/AfterClfileOutput)
@@ -31,6 +36,7 @@ using System.Reflection;
 using System.Runtime.InteropServices;
 using Extensibility;
 using Microsoft.Win32;
+using Forms = System.Windows.Forms;
 
 namespace EspritHost
 {
@@ -63,9 +69,14 @@ namespace EspritHost
                     switch (option)
                     {
                         case "--addin": break;
-                        case "--open": Application.OpenDocument(value); break;
+                        case "--open": Open(value); break;
+                        case "--select": Select(value); break;
                         case "--pick": Application.QueuePick(value); break;
-                        case "--run": ok &= RunCommand(value); break;
+                        case "--run":
+                            var before = Forms.Application.OpenForms.Cast<Forms.Form>().ToList();
+                            ok &= RunCommand(value);
+                            RunMessageLoop(before);
+                            break;
                         case "--edit": EditTechnology(value); break;
                         case "--post": Post(value); break;
                         case "--simulate": Simulate(value); break;
@@ -124,7 +135,16 @@ namespace EspritHost
             return true;
         }
 
-        /// <summary>Closes the document, raises BeforeQuit and disconnects each add-in (errors are reported).</summary>
+        /// <summary>Runs the window message loop while a visible form that is not one of these (one that
+        /// the command opened, e.g. a modeless window) is still open.</summary>
+        private static void RunMessageLoop(List<Forms.Form> before)
+        {
+            Forms.Form form;
+            while ((form = Forms.Application.OpenForms.Cast<Forms.Form>().FirstOrDefault(f => f.Visible && !before.Contains(f))) != null)
+                Forms.Application.Run(new Forms.ApplicationContext(form));
+        }
+
+        /// <summary>Raises BeforeQuit, closes the document and disconnects each add-in (errors are reported).</summary>
         public void Exit()
         {
             Application.Quit();

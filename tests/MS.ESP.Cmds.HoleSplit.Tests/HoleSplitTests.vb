@@ -2,7 +2,8 @@ Imports System.Windows.Forms
 
 ''' <summary>
 ''' HoleSplit run by the host stand-in on its example document (hole feature 2 of four points);
-''' its modeless form is driven through its own controls and closed.
+''' its modeless form is driven through its own controls and closed, after RunCommand or while
+''' the host's message loop runs.
 ''' </summary>
 Public Class HoleSplitTests
 
@@ -64,6 +65,35 @@ Public Class HoleSplitTests
                                                End Sub)
         Assert.Equal(1, Document.FeaturePtops.Count)
         Assert.Equal(4, Document.FeaturePtops.Item(1).Count)
+    End Sub
+
+    <Fact>
+    Public Sub TheHostRunsTheFormOfTheSelectedFeatureUntilItIsClosedAndSavesTheSplit()
+        Dim Output As String = Path.Combine(Path.GetTempPath(), "HoleSplit" & Guid.NewGuid().ToString("N") & ".xml")
+        ' The form is worked, as the user works it, while the host's message loop runs.
+        Dim Driven As Boolean = False
+        Dim Drive As EventHandler = Sub(sender, e)
+                                        Dim Form As HoleSplit = Application.OpenForms.OfType(Of HoleSplit)().SingleOrDefault()
+                                        If Driven OrElse Form Is Nothing Then Return
+                                        Driven = True
+                                        Form.LstSet1.SetSelected(2, True)
+                                        Form.LstSet1.SetSelected(3, True)
+                                        Form.cmdToSet2.PerformClick()
+                                        Form.cmdSplit.PerformClick()
+                                        Form.cmdClose.PerformClick()
+                                    End Sub
+        AddHandler Application.Idle, Drive
+        Try
+            Assert.Equal(0, New EspritHost.Host().Run({"--addin", "MS.ESP.Cmds.HoleSplit.Connect", "--open", Path.Combine(EspritHost.Host.ProgramFolder, "HoleSplit.xml"),
+                                                       "--select", "2", "--run", CommandName, "--save", Output}))
+        Finally
+            RemoveHandler Application.Idle, Drive
+            For Each Form As HoleSplit In Application.OpenForms.OfType(Of HoleSplit)().ToList()
+                Form.Close()
+            Next
+        End Try
+        Assert.True(Driven)
+        Assert.Equal({"0 0|10 0", "10 10|0 10"}, XElement.Load(Output).<FeaturePtop>.Select(Function(F) String.Join("|", F.<Points>.<Point>.Select(Function(P) P.@X & " " & P.@Y))).ToArray())
     End Sub
 
 End Class

@@ -70,11 +70,11 @@ namespace Esprit
             return overridden;
         }
 
-        /// <summary>Host side: the host is shutting down.</summary>
+        /// <summary>Host side: the host is shutting down (BeforeQuit, then the document closes).</summary>
         public void Quit()
         {
-            CloseDocument();
             BeforeQuit?.Invoke();
+            CloseDocument();
         }
     }
 

@@ -8,6 +8,9 @@ namespace EspritSolids
     {
         public SolidFace() { Type = SolidEntityType.igSolidFace; }
 
+        /// <summary>Stand-in side: the face's Key in the document file (the host's --select finds the face by it).</summary>
+        public string Key { get; set; }
+
         public SolidBody SolidBody { get; set; }
 
         public ISolidLoops SolidLoops { get; } = new SolidLoops();

@@ -1,5 +1,6 @@
 // Stand-in for the host API: a technology. It holds its parameters in order; AddClCode adds a
-// user parameter, Item finds one by CL code or by name.
+// user parameter (or answers the one already there with that CL code), Item finds one by CL code
+// or by name.
 using System;
 using System.Collections;
 using System.Collections.Generic;
@@ -46,7 +47,7 @@ namespace EspritTechnology
 
         public Parameter AddClCode(int ClCode, espTechnologyCodeType CodeType, string Name)
         {
-            if (HasClCode(ClCode)) throw new ArgumentException("CL code " + ClCode + " exists");
+            if (HasClCode(ClCode)) return this[ClCode.ToString()];
             var p = new Parameter(ClCode, CodeType, Name, true);
             _parameters.Add(p);
             return p;
