@@ -57,7 +57,7 @@ Public MustInherit Class HubAddIn
     End Sub
 
     Private Sub _ConnectionManager_DocumentClosed(ByVal espritIsShuttingDown As Boolean) Handles _ConnectionManager.DocumentClosed
-        Log.Add(Name & " closed")
+        Log.Add(Name & " closed" & If(espritIsShuttingDown, " at shutdown", ""))
     End Sub
 
     Private Sub _ConnectionManager_AddInDisconnect() Handles _ConnectionManager.AddInDisconnect
@@ -93,7 +93,7 @@ Public Class ConnectionManagerTests
 
         Assert.Equal({"HubAddInA connect " & before + 1, "HubAddInB connect " & before + 2,
                       "HubAddInA initialize Hub.xml", "HubAddInB initialize Hub.xml",
-                      "HubAddInA closed", "HubAddInB closed",
+                      "HubAddInA closed at shutdown", "HubAddInB closed at shutdown",
                       "HubAddInA disconnect " & before + 2, "HubAddInA shutdown",
                       "HubAddInB disconnect " & before + 1, "HubAddInB shutdown"}, HubAddIn.Log)
         Assert.Equal(before, ConnectionsManager.ConnectionCount)

@@ -14,14 +14,24 @@ Public Class FXHoleRecognitionTests
     ''' saved hole features.
     ''' </summary>
     Private Shared Function _Run(ByVal Unit As String, ParamArray Diameters() As Double) As XElement()
+        Return _Run(Unit, Diameters.Select(Function(D) <CadFeature Diameter=<%= D %> Depth="10" X=<%= D %> Y="0" Z="0"/>))
+    End Function
+
+    ''' <summary>
+    ''' Runs the command, after these host options, on a document of the unit with these CAD
+    ''' features; the saved hole features.
+    ''' </summary>
+    Private Shared Function _Run(ByVal Unit As String, ByVal Features As IEnumerable(Of XElement), ParamArray Options() As String) As XElement()
         Dim Input As String = Path.Combine(Path.GetTempPath(), "FXHoles" & Guid.NewGuid().ToString("N") & ".xml")
         Dim Output As String = Path.ChangeExtension(Input, ".out.xml")
-        Dim Features = Diameters.Select(Function(D) <CadFeature Diameter=<%= D %> Depth="10" X=<%= D %> Y="0" Z="0"/>)
         Dim Document As XElement = <Document MachiningType="espMill" SystemUnit=<%= Unit %>>
                                        <CadFiles><CadFile FileName="Part.stp"><CadFeatures><%= Features %></CadFeatures></CadFile></CadFiles>
                                    </Document>
         Document.Save(Input)
-        _RunCommand(Function() New EspritHost.Host().Run({"--addin", ProgId, "--open", Input, "--run", CommandName, "--save", Output}) = 0)
+        Dim Args As New List(Of String) From {"--addin", ProgId, "--open", Input}
+        Args.AddRange(Options)
+        Args.AddRange({"--run", CommandName, "--save", Output})
+        _RunCommand(Function() New EspritHost.Host().Run(Args.ToArray()) = 0)
         Return XElement.Load(Output).<FeaturePtop>.ToArray()
     End Function
 
@@ -66,23 +76,15 @@ Public Class FXHoleRecognitionTests
     End Sub
 
     <Fact>
-    Public Sub AGroupedCylindricalFaceLimitsRecognitionToItsFeatureAndPattern()
-        Dim Host As New EspritHost.Host()
-        Assert.True(Host.ConnectAddIn(ProgId))
-        Dim Document As Esprit.Document = Host.Application.NewDocument()
-        Dim File As New Esprit.CadFile
-        For Each Pattern As String In {"A", "A", ""}
-            File.CadFeatures.Add(New Esprit.CadFeature With {.Diameter = 5, .Pattern = Pattern})
-        Next
-        Document.CadFiles.Add(File)
-        Dim Face As New EspritSolids.SolidFace
-        Face.SolidSurface.SurfaceType = EspritSolids.SolidSurfaceType.geoSurfaceCylinder
-        CType(File.CadFeatures.Item(1).Faces, EspritSolids.SolidFaces).Add(Face)
-        Document.Group.Add(Face)
-
-        _RunCommand(Function() Host.RunCommand(CommandName))
-        Assert.Equal(2, Document.FeaturePtops.Count)
-        Assert.Equal("M6x1", Document.FeaturePtops.Item(2).CustomProperties.Item("ThreadName").Value)
+    Public Sub ASelectedCylindricalFaceLimitsRecognitionToItsFeatureAndPattern()
+        Dim Holes As XElement() = _Run("espUnitMilliMeter", {
+            <CadFeature Diameter="5" Depth="10" X="0" Pattern="A">
+                <Faces><SolidFace Key="F1"><SolidSurface SurfaceType="geoSurfaceCylinder"/></SolidFace></Faces>
+            </CadFeature>,
+            <CadFeature Diameter="5" Depth="10" X="10" Pattern="A"/>,
+            <CadFeature Diameter="5" Depth="10" X="20"/>}, "--select", "F1")
+        Assert.Equal(2, Holes.Length)
+        Assert.Equal({"ThreadName=M6x1", "ThreadSize=6", "ThreadPitch=1"}, _Thread(Holes(1)))
     End Sub
 
 End Class

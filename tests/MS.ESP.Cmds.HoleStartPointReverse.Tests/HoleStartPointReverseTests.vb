@@ -46,7 +46,7 @@ Public Class HoleStartPointReverseTests
         Below.Wz = -1
         Dim PTop As Esprit.FeaturePtop = Document.FeaturePtops.Item(1)
         PTop.CustomProperties.Add("CAD Feature", "CAD Feature", EspritConstants.espPropertyType.espPropertyTypeText, "Hole 1")
-        Document.Group.Add(PTop)
+        Host.Select(PTop.Key)
 
         Assert.True(Host.RunCommand(CommandName))
         Dim Reversed As Esprit.FeaturePtop = Document.FeaturePtops.Item(2)
