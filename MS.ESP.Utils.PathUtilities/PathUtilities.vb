@@ -1,8 +1,8 @@
 Imports Microsoft.Win32
 
 ''' <summary>
-''' The host's folders: its install folder is the registry value CurrentPath under HKLM
-''' Software\[Wow6432Node\]D.P.Technology\esprit; its data folders are under "Data" there. A module,
+''' The host's folders: its install folder is the registry value CurrentPath under the host's
+''' registry key in HKLM; its data folders are under "Data" there. A module,
 ''' so callers that import the namespace may call its members unqualified.
 ''' </summary>
 Public Module PathUtilities

@@ -29,22 +29,22 @@ Public Class XMLReadUtilities
         End If
     End Sub
 
-    Public Shared Sub GetAttribute(ByVal Node As XmlNode, ByVal Name As String, ByRef Value As String, Optional ByVal IsNullAllowed As Boolean = False)
+    Public Shared Sub GetAttribute(ByRef Node As XmlNode, ByRef Name As String, ByRef Value As String, Optional ByVal IsNullAllowed As Boolean = False)
         Dim Text As String = Nothing
         If _TryGetAttribute(Node, Name, Text, IsNullAllowed) Then Value = Text
     End Sub
 
-    Public Shared Sub GetAttribute(ByVal Node As XmlNode, ByVal Name As String, ByRef Value As Double, Optional ByVal IsNullAllowed As Boolean = False)
+    Public Shared Sub GetAttribute(ByRef Node As XmlNode, ByRef Name As String, ByRef Value As Double, Optional ByVal IsNullAllowed As Boolean = False)
         Dim Text As String = Nothing
         If _TryGetAttribute(Node, Name, Text, IsNullAllowed) Then Value = _ToDouble(Text)
     End Sub
 
-    Public Shared Sub GetAttribute(ByVal Node As XmlNode, ByVal Name As String, ByRef Value As Integer, Optional ByVal IsNullAllowed As Boolean = False)
+    Public Shared Sub GetAttribute(ByRef Node As XmlNode, ByRef Name As String, ByRef Value As Integer, Optional ByVal IsNullAllowed As Boolean = False)
         Dim Text As String = Nothing
         If _TryGetAttribute(Node, Name, Text, IsNullAllowed) Then Value = CInt(_ToDouble(Text))
     End Sub
 
-    Public Shared Sub GetAttribute(ByVal Node As XmlNode, ByVal Name As String, ByRef Value As Boolean, Optional ByVal IsNullAllowed As Boolean = False)
+    Public Shared Sub GetAttribute(ByRef Node As XmlNode, ByRef Name As String, ByRef Value As Boolean, Optional ByVal IsNullAllowed As Boolean = False)
         Dim Text As String = Nothing
         If _TryGetAttribute(Node, Name, Text, IsNullAllowed) Then Value = _ToBoolean(Text)
     End Sub

@@ -21,10 +21,6 @@ Partial Public Class EspritManager
       _EspritManager = manager
     End If
   End Sub
-  ''' <summary>
-  ''' Only the first call uses espritApplication. Later calls return the existing instance and
-  ''' ignore the argument.
-  ''' </summary>
   Private Sub New(espritApplication As Esprit.Application)
     ' Fills the application-wide objects once and attaches the application events handled below.
     _Application = espritApplication
@@ -44,6 +40,10 @@ Partial Public Class EspritManager
     AddHandler espritApplication.BeforeQuit, AddressOf Application_BeforeQuit
   End Sub
 
+  ''' <summary>
+  ''' Only the first call uses espritApplication. Later calls return the existing instance and
+  ''' ignore the argument.
+  ''' </summary>
   Public Shared Function GetEspritManager(espritApplication As Esprit.Application) As EspritManager
     If _EspritManager Is Nothing Then
       _EspritManager = New EspritManager(espritApplication)

@@ -233,6 +233,15 @@ Public Class OutputWindowUtilities
     End Sub
 
 
+    ''' <summary>
+    ''' Writes to the output window of the given application, for callers that hold the application
+    ''' rather than the manager.
+    ''' </summary>
+    Public Shared Sub WriteLine(ByVal application As Esprit.Application, ByVal text As String)
+        application.OutputWindow.Text(text & vbCrLf)
+    End Sub
+
+
     Public Shared Sub WriteSectionFooter(Optional ByVal description As String = "End With")
         ' The footer outdents before writing and the header writes before indenting, so each
         ' header and footer pair lines up at the same level.

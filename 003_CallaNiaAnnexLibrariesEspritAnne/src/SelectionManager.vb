@@ -207,10 +207,20 @@ Public Class SelectionManager
         ' selection sets in the document.
         Dim savedSelectionNames As List(Of String) = GetSavedSelectionNames()
 
-        ' A name that is already free is returned unchanged, with no number added. Otherwise
-        ' numbers start at 1 and climb until a free name is found. If "Sel" and "Sel1" are
-        ' taken, the result is "Sel2". The number is appended directly, with no separator.
-        Return StringUtilities.GetUniqueStringName(baseName, savedSelectionNames)
+        ' A name that is already free is returned unchanged, with no number added.
+        If Not savedSelectionNames.Contains(baseName) Then
+            Return baseName
+        Else
+            Dim count As Integer = 0
+            Dim uniqueName As String
+            ' Numbers start at 1 and climb until a free name is found. If "Sel" and "Sel1" are
+            ' taken, the result is "Sel2". The number is appended directly, with no separator.
+            Do
+                count += 1
+                uniqueName = baseName & count
+            Loop While savedSelectionNames.Contains(uniqueName)
+            Return uniqueName
+        End If
     End Function
 
     ''' <summary>

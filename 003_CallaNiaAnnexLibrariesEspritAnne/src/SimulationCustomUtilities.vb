@@ -113,7 +113,7 @@ Public Class SimulationCustomUtilities
     Public Shared Sub OutputAxisPosition(ByVal document As Esprit.Document, ByVal description As String, ByVal axisKey As String, ByVal position As Double)
         ' Writes "description: key=value" with the value rounded to
         ' OutputWindowUtilities.roundDigits.
-        OutputWindowUtilities.WriteLine(description & ": " & axisKey & "=" & Math.Round(position, OutputWindowUtilities.roundDigits))
+        OutputWindowUtilities.WriteLine(document.Application, description & ": " & axisKey & "=" & Math.Round(position, OutputWindowUtilities.roundDigits))
     End Sub
 
 #End Region

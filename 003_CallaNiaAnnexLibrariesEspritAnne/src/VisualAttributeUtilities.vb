@@ -25,7 +25,7 @@ Public Class VisualAttributeUtilities
     ''' 32768 and Blue (0,0,255) gives 16711680.
     ''' </summary>
     Private Shared Function ToUInt32(ByVal color As Drawing.Color) As UInteger
-        Return CallaNia.AnnexLibraries.UtilityAnnex.ColorUtilities.ToUInt32(color)
+        Return CType(Drawing.ColorTranslator.ToOle(color), UInteger)
     End Function
 
 #End Region

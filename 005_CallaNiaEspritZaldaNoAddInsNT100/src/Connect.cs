@@ -148,7 +148,7 @@ namespace CallaNia.EspritZaldaNoAddIns.NT1000FileVersionUpdater {
         /// name and description.
         /// </summary>
         [ComRegisterFunction()]
-        public static new void RegisterFunction(Type t) {
+        public static void RegisterFunction(Type t) {
             AnnexLibraries.AddInRegistrationUtilities.RegisterEspritAddIn(AnnexLibraries.AddInRegistrationUtilities.GetFullyQualifiedName(t),
                                                                           My.Resources.Resources.AddInFriendlyName, My.Resources.Resources.AddInDescription, -1);
         }

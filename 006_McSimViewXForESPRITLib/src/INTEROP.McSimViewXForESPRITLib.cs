@@ -271,25 +271,6 @@ namespace McSimViewXForESPRITLib {
 
         partial void ReleaseConnectionPoint();
 
-        partial void ReleaseConnectionPoint()
-        {
-            lock (this)
-            {
-                // Init was never run, so nothing is advised and nothing is held.
-                if (m_ConnectionPoint == null)
-                {
-                    return;
-                }
-                foreach (_DMcSimViewXForESPRITEvents_SinkHelper sink in m_aEventSinkHelpers)
-                {
-                    m_ConnectionPoint.Unadvise(sink.m_dwCookie);
-                }
-                m_aEventSinkHelpers = null;
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
-                m_ConnectionPoint = null;
-            }
-        }
-
         public void Dispose()
         {
             ReleaseConnectionPoint();

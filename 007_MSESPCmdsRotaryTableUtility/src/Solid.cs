@@ -45,11 +45,11 @@ namespace MS.ESP.Cmds.RotaryTableUtility
             try
             {
                 string lAttributeName = "Name";
-                XMLReadUtilities.GetAttribute(XmlNode, lAttributeName, ref _Name, false);
+                XMLReadUtilities.GetAttribute(ref XmlNode, ref lAttributeName, ref _Name, false);
 
                 lDir = Path.GetDirectoryName(new Uri(XmlNode.BaseURI).LocalPath);
                 lAttributeName = "FileName";
-                XMLReadUtilities.GetAttribute(XmlNode, lAttributeName, ref lFileName, false);
+                XMLReadUtilities.GetAttribute(ref XmlNode, ref lAttributeName, ref lFileName, false);
                 _FilePath = Path.Combine(lDir, lFileName);
             }
             catch (Exception ex)

@@ -110,7 +110,7 @@ Public Class Command
     End Sub
 
     Private Sub _GetReferenceElement(ByRef GraphicObject As Esprit.GraphicObject)
-        Dim GO(4) As EspritConstants.espGraphicObjectType
+        Dim GO(5) As EspritConstants.espGraphicObjectType
 
         Try
             GO(0) = EspritConstants.espGraphicObjectType.espSurface

@@ -87,7 +87,7 @@ Public Class Command : Inherits ICommand
                 Throw New Exception
             End If
         Catch ex As Exception
-            PTop = Nothing
+
         End Try
     End Sub
 

@@ -624,7 +624,6 @@ Public Class LatheStation
                 For Each CustomMachineSolid As Esprit.CustomMachineSolid In .CustomMachineSolids
                     If _IsAssignedSolid(CustomMachineSolid) Then
                         _Model = IModel.Create(CustomMachineSolid.StlFileName)
-                        If _Model Is Nothing Then Exit For
                         With _Model
                             .Name = CustomMachineSolid.Name
                             ' Esprit keeps the color as an unsigned OLE value, so it is

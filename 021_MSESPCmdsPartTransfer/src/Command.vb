@@ -91,7 +91,9 @@ Public Class Command
     Protected Overrides Sub SetEnabled()
         MyBase.SetEnabled()
 
-        _IsEnabled = _IsEnabled AndAlso IsSubSpindleExisting(_Document)
+        ' Assigned after the base call, so the sub spindle check alone decides _IsEnabled and
+        ' replaces whatever the base computed.
+        _IsEnabled = IsSubSpindleExisting(_Document)
     End Sub
 
     Private Sub SetTemplatePath()

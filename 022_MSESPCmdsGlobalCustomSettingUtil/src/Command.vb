@@ -7,6 +7,31 @@ Imports MS.ESP.Utils.PathUtilities
 Public Class Command
     Inherits MS.ESP.Templates.ICommand
 
+#Region "Control Events"
+
+    ''' <summary>
+    ''' Base handling runs first, then AddHandlers, for every opened document.
+    ''' </summary>
+    Protected Shadows Sub _Application_AfterDocumentOpen(ByVal FileName As String) Handles _Application.AfterDocumentOpen
+        MyBase._Application_AfterDocumentOpen(FileName)
+
+        AddHandlers()
+    End Sub
+
+    Protected Shadows Sub _Application_AfterNewDocumentOpen() Handles _Application.AfterNewDocumentOpen
+        MyBase._Application_AfterNewDocumentOpen()
+
+        AddHandlers()
+    End Sub
+
+    Protected Shadows Sub _Application_AfterTemplateOpen(ByVal FileName As String) Handles _Application.AfterTemplateOpen
+        MyBase._Application_AfterTemplateOpen(FileName)
+
+        AddHandlers()
+    End Sub
+
+#End Region
+
 #Region "Class Members"
 
     ''' <summary>

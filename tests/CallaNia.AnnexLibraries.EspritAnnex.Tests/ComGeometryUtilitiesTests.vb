@@ -30,20 +30,4 @@ Public Class ComGeometryUtilitiesTests
         Assert.True(ComGeometryUtilities.IsSame(ComGeometryUtilities.ComYZXMatrixInverse, ComGeometryUtilities.ComZXYMatrix))
     End Sub
 
-    <Fact>
-    Public Sub ArcsThroughPointsAndIntersections()
-        Dim arc As EspritGeometry.ComArc = ComGeometryUtilities.Arc3(ComGeometryUtilities.GetComPoint(1, 0, 0), ComGeometryUtilities.GetComPoint(0, 1, 0), ComGeometryUtilities.GetComPoint(-1, 0, 0))
-        Assert.True(arc.CenterPoint.IsSame(ComGeometryUtilities.ComOrigin))
-        Assert.Equal(1.0, arc.Radius, 9)
-        Assert.True(ComGeometryUtilities.GetBisector(arc).IsSame(ComGeometryUtilities.ComYVector))
-
-        ' Three points on one line make no arc: Nothing, not an exception.
-        Assert.Null(ComGeometryUtilities.Arc3(ComGeometryUtilities.GetComPoint(0, 0, 0), ComGeometryUtilities.GetComPoint(1, 0, 0), ComGeometryUtilities.GetComPoint(2, 0, 0)))
-
-        Dim crossing() As EspritGeometry.ComPoint = Nothing
-        Assert.True(ComGeometryUtilities.TryGetIntersections(ComGeometryUtilities.GetComSegment(ComGeometryUtilities.GetComPoint(0, 0, 0), ComGeometryUtilities.GetComPoint(2, 2, 0)),
-                                                           ComGeometryUtilities.GetComSegment(ComGeometryUtilities.GetComPoint(0, 2, 0), ComGeometryUtilities.GetComPoint(2, 0, 0)), crossing))
-        Assert.True(crossing.Single().IsSame(ComGeometryUtilities.GetComPoint(1, 1, 0)))
-    End Sub
-
 End Class

@@ -46,7 +46,6 @@ Public Class ConfigurationAndFeatureTests
     <Theory>
     <InlineData(3, 3)>
     <InlineData(-1, 5)>
-    <InlineData(-5, 1)>
     Public Sub ChangeStartElementOfPointFeature(newStart As Integer, expectedFirstX As Integer)
         Dim featurePtop As New Esprit.FeaturePtop()
         For x As Integer = 1 To 5

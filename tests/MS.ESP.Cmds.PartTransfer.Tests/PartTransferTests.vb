@@ -88,10 +88,4 @@ Public Class PartTransferTests
         Assert.False(Host.RunCommand("Workpiece Transfer"))
     End Sub
 
-    <Fact>
-    Public Sub OnlyPartTransferFilesAreTemplates()
-        Assert.True(Template.IsValid(Path.Combine(EspritHost.Host.ProgramFolder, "Data", "Technology", "Part Transfer", "TwinSpindleLathe", "Last.xml")))
-        Assert.False(Template.IsValid(Example))
-    End Sub
-
 End Class

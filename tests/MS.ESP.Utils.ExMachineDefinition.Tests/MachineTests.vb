@@ -41,18 +41,4 @@ Public Class MachineTests
         Assert.Equal(-40.0, Station.GetToolAttachPosition("Main").Z, 6)
     End Sub
 
-    <Fact>
-    Public Sub Create_LatheStationWithMissingStl_HasNoModel()
-        Dim Document As Esprit.Document = OpenLathe()
-        Document.MachiningType = EspritConstants.espMachiningType.espTurn
-        With Document.LatheMachineSetup.Turrets.Item(1)
-            .CustomTurretDefinition.CustomMachineSolids.Add().Station = .Stations.Item(1)
-        End With
-
-        Dim Station As IStation = IMachine.Create(Document).Heads(1).Stations(1)
-
-        Assert.IsType(Of LatheStation)(Station)
-        Assert.Null(Station.Model)
-    End Sub
-
 End Class

@@ -1,4 +1,4 @@
-// Stand-in for the host API: x
+// Stand-in for the host API: a graphic object's index in the document's graphics collection.
 using System;
 using System.Collections.Generic;
 using EspritConstants;

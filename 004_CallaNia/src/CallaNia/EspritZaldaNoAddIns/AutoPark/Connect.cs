@@ -147,7 +147,7 @@ namespace CallaNia.EspritZaldaNoAddIns.AutoPark {
         #region "COM Registration Functions"
 
         [ComRegisterFunction()]
-        public static new void RegisterFunction (Type t) {
+        public static void RegisterFunction (Type t) {
             AddInRegistrationUtilities.RegisterEspritAddIn(AddInRegistrationUtilities.GetFullyQualifiedName(t), My.Resources.Resources.AddInFriendlyName, My.Resources.Resources.AddInDescription, -1);
         }
 
