@@ -32,6 +32,12 @@ Public Class FeaturePTopUtilities
             .Depth = FeaturePtop.Depth
             .Diameter = FeaturePtop.Diameter
             .Through = FeaturePtop.Through
+            .Type = FeaturePtop.Type
+            .BottomAngle = FeaturePtop.BottomAngle
+            .ChamferAngle = FeaturePtop.ChamferAngle
+            .CounterBoreDepth = FeaturePtop.CounterBoreDepth
+            .CounterBoreDiameter = FeaturePtop.CounterBoreDiameter
+            .WorkCoordinate = FeaturePtop.WorkCoordinate
             .Color = FeaturePtop.Color
             .Layer = FeaturePtop.Layer
         End With

@@ -238,7 +238,8 @@ Partial Public NotInheritable Class ConnectionManager
 
   ''' <summary>
   ''' Disconnects the AddIn: raises AddInDisconnect (and EspritApplicationShutdown when the host
-  ''' shuts down), uncounts the connection and detaches the application events.
+  ''' shuts down), uncounts the connection, disposes its connections manager (which releases the
+  ''' host's objects once the host shuts down and no AddIn is left) and detaches the application events.
   ''' </summary>
   Public Sub OnDisconnection(ByVal RemoveMode As Extensibility.ext_DisconnectMode) Implements IConnectionManager.OnDisconnection
     RaiseEvent AddInDisconnect()
@@ -246,6 +247,7 @@ Partial Public NotInheritable Class ConnectionManager
       RaiseEvent EspritApplicationShutdown()
     End If
     ConnectionsManager.Remove(Me, RemoveMode)
+    addInConnectionsManager.Dispose()
     If espritApplication IsNot Nothing Then
       RemoveHandler espritApplication.AfterDocumentOpen, AddressOf EspritApplication_AfterDocumentOpen
       RemoveHandler espritApplication.AfterTemplateOpen, AddressOf EspritApplication_AfterTemplateOpen

@@ -257,7 +257,8 @@ Public Class MachineSetupUtilities
         Catch comException As System.Runtime.InteropServices.COMException
             Return False
         End Try
-        Return (Not (returnAxis Is Nothing))
+        returnAxis = Nothing
+        Return False
     End Function
 
     ''' <summary>

@@ -78,11 +78,15 @@ Public Class SteadyRestSetup
             For Each Item As ListViewItem In LstSteadyRest.Items
                 If Item.Checked Then
                     Order.Add(Item.Text)
-                Else
-                    _Command.DeleteSteadyRest(Item.Text)
                 End If
             Next
             _Command.WriteESPRITSteadyRests(Order)
+            ' The unchecked ones go only once the write has succeeded, so a failed OK keeps them.
+            For Each Item As ListViewItem In LstSteadyRest.Items
+                If Not Item.Checked Then
+                    _Command.DeleteSteadyRest(Item.Text)
+                End If
+            Next
         Catch ex As Exception
             MessageBox.Show(My.Resources.TXT_MACHINESETUP_MESSAGE6 & vbCrLf & ex.Message, Me.Text)
             Return

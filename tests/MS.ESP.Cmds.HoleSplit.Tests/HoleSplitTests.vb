@@ -54,6 +54,9 @@ Public Class HoleSplitTests
         Assert.Equal({"0 0", "10 0"}, _Points(Original))
         Assert.Equal({"10 10", "0 10"}, _Points(Copy))
         Assert.Same(Original.Plane, Copy.Plane)
+        ' The second half is the same counterbored mill hole.
+        Assert.Equal({"espFeatureTypeMill", "118", "90", "4", "11"}, {Copy.Type.ToString(), CStr(Copy.BottomAngle), CStr(Copy.ChamferAngle), CStr(Copy.CounterBoreDepth), CStr(Copy.CounterBoreDiameter)})
+        Assert.Same(Original.WorkCoordinate, Copy.WorkCoordinate)
     End Sub
 
     <Fact>

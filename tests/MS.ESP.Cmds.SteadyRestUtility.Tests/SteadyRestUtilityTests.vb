@@ -90,6 +90,41 @@ Public Class SteadyRestUtilityTests
     End Sub
 
     <Fact>
+    Public Sub ASteadyRestCheckedAgainAfterAFailedOKIsWritten()
+        ' The example document with one turret, where the on-turret steady rest can't be written.
+        Dim Input As String = Path.Combine(Path.GetTempPath(), "SteadyRest" & Guid.NewGuid().ToString("N") & ".xml")
+        Dim Document As XElement = XElement.Load(Path.Combine(EspritHost.Host.ProgramFolder, "SteadyRestLathe.xml"))
+        Document.<LatheMachineSetup>.<Turrets>.<Turret>.Last().Remove()
+        Document.Save(Input)
+        Dim Messages As New List(Of String)
+        Dim Visible As Boolean
+        Dim CloseMessages As EventHandler = Sub(sender, e)
+                                                For Each Box As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form)().Where(Function(F) Not TypeOf F Is SteadyRestSetup).ToList()
+                                                    Messages.Add(Box.Text) : Box.Close()
+                                                Next
+                                            End Sub
+        _WhenFormShows(Sub(Form)
+                           Dim Items = Form.LstSteadyRest.Items
+                           AddHandler System.Windows.Forms.Application.Idle, CloseMessages
+                           Try
+                               Items(1).Checked = True
+                               Form.CmdContinue.PerformClick()
+                               Visible = Form.Visible
+                               Items(0).Checked = True
+                               Items(1).Checked = False
+                               Form.CmdContinue.PerformClick()
+                           Finally
+                               RemoveHandler System.Windows.Forms.Application.Idle, CloseMessages
+                           End Try
+                       End Sub)
+        Assert.Equal(0, New EspritHost.Host().Run({"--addin", "MS.ESP.Cmds.SteadyRestUtility.Connect", "--open", Input, "--run", "Steady Rest Utility", "--save", Input & ".saved.xml"}))
+
+        Assert.True(Visible)
+        Assert.Equal(1, Messages.Count)
+        Assert.Equal({"SR1"}, XElement.Load(Input & ".saved.xml").<LatheMachineSetup>.<SteadyRests>.<SteadyRest>.Select(Function(S) S.@Name).ToArray())
+    End Sub
+
+    <Fact>
     Public Sub SteadyRestsOfBothTypesAreWrittenWithTheirValuesAndReadBackTheSame()
         Dim Setup As Esprit.LatheMachineSetup = Nothing
         Dim Command As Command = _Command(2, Setup)

@@ -12,14 +12,15 @@ namespace NT1000FileVersionUpdater.Tests
     /// </summary>
     public class NT1000FileVersionUpdaterTests
     {
-        private static string Write(string model, string extension)
+        private const string BAndA = "<CustomMachineAxis Label='B' Type='espLinear' Uz='1'/><CustomMachineAxis Label='A' Type='espRotational' Uz='1'/>";
+
+        private static string Write(string model, string extension, string axes = BAndA)
         {
             string document = Path.Combine(Path.GetTempPath(), "NT1000" + Guid.NewGuid().ToString("N") + extension);
             XElement.Parse(
                 "<Document MachiningType='espTurn'><LatheMachineSetup CustomSettingStr1='NT' CustomSettingStr2='" + model + "'><Spindles>" +
                 "<Spindle Name='Main' Type='espMainSpindle'/><Spindle Name='Sub' Type='espTurretMountedSpindle'><Turret TurretID='2'><CustomTurretDefinition><CustomMachineAxes>" +
-                "<CustomMachineAxis Label='B' Type='espLinear' Uz='1'/><CustomMachineAxis Label='A' Type='espRotational' Uz='1'/>" +
-                "</CustomMachineAxes></CustomTurretDefinition></Turret></Spindle></Spindles></LatheMachineSetup>" +
+                axes + "</CustomMachineAxes></CustomTurretDefinition></Turret></Spindle></Spindles></LatheMachineSetup>" +
                 "<Operation Key='1' Name='Rough'><Technology _type='EspritTechnology.Technology'/></Operation></Document>")
                 .Save(document);
             return document;
@@ -54,6 +55,15 @@ namespace NT1000FileVersionUpdater.Tests
             Run("--open", template, "--save", opened, "--post", template + ".cl.xml", "--save", posted);
             Assert.Null(FileVersion(XElement.Load(opened).Element("Operation").Element("Technology")));
             Assert.Equal("2", FileVersion(XElement.Load(posted).Element("Operation").Element("Technology")));
+        }
+
+        [Fact]
+        public void ATurretWithoutAnAAxisIsLeftAsItIs()
+        {
+            string document = Write("1000", ".xml", "<CustomMachineAxis Label='B' Type='espLinear' Uz='1'/>");
+            XElement saved = Run("--open", document, "--save", document + ".saved.xml");
+            Assert.Equal(new[] { "B" }, Axes(saved));
+            Assert.Null(FileVersion(saved.Element("LatheMachineSetup")));
         }
 
         [Fact]
