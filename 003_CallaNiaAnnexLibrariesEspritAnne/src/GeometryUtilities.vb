@@ -1026,7 +1026,7 @@ Public Class GeometryUtilities
             ' returnIntersections is assigned only after ToArray succeeds. If Intersect or the
             ' cast throws, the caller's array keeps its previous value. If nothing intersects, it
             ' becomes an empty array.
-            returnIntersections = GeoUtility.Intersect(geomObjects(0), geomObjects(1)).Cast(Of EspritGeometry.ComPoint).ToArray()
+            returnIntersections = CType(GeoUtility.Intersect(geomObjects(0), geomObjects(1)), IEnumerable).Cast(Of EspritGeometry.ComPoint).ToArray()
             Return returnIntersections.Any()
         Catch ex As Exception
             ' Every exception from the intersection call is turned into False, so a failed

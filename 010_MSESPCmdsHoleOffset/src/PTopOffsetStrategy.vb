@@ -1,8 +1,9 @@
 ''' <summary>
 ''' Moves each point of a hole feature along the hole axis by the distance that puts it on the
 ''' reference element: the height of a line (its point nearest the hole's axis line through the
-''' point) or of an arc's centre, measured along the axis. Surfaces, solids and edges need the
-''' host's solid modelling to intersect; where the host gives no intersection a point stays.
+''' point) or of an arc's centre, measured along the axis. Surfaces, solids and edges: the host
+''' intersects the point's axis line with them (the intersection nearest the point counts); where
+''' the host gives no intersection a point stays.
 ''' </summary>
 Public Class PTopOffsetStrategy
 
@@ -44,7 +45,14 @@ Public Class PTopOffsetStrategy
             Distance = (Arc.X - Point.X) * _Ax + (Arc.Y - Point.Y) * _Ay + (Arc.Z - Point.Z) * _Az
             Return True
         End If
-        Return False
+        Dim Intersections() As EspritGeometry.ComPoint = Nothing
+        If Not CallaNia.AnnexLibraries.EspritAnnex.GeometryUtilities.TryGetIntersections(_Document.GetLine(Point, _Ax, _Ay, _Az), Reference, Intersections) Then Return False
+        Distance = Double.MaxValue
+        For Each Intersection As EspritGeometry.ComPoint In Intersections
+            Dim D As Double = (Intersection.X - Point.X) * _Ax + (Intersection.Y - Point.Y) * _Ay + (Intersection.Z - Point.Z) * _Az
+            If Math.Abs(D) < Math.Abs(Distance) Then Distance = D
+        Next
+        Return True
     End Function
 
     ' The point of the line nearest the axis line through Point (the line's own point when the two

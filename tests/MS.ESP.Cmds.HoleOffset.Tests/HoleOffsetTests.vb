@@ -81,4 +81,17 @@ Public Class HoleOffsetTests
         Assert.Equal(2.0, PTop.Item(1).Z, 9)
     End Sub
 
+    <Fact>
+    Public Sub AnEdgeMovesEachPointToWhereItsAxisMeetsItAndLeavesAPointWhoseAxisMissesIt()
+        Dim Application As New Esprit.Application
+        Dim Document As Esprit.Document = Application.NewDocument()
+        Dim PTop As Esprit.FeaturePtop = Document.FeaturePtops.Add(New Esprit.Point(0, 0, 0))
+        PTop.Add(New Esprit.Point(10, 0, 0))
+        PTop.Plane = Document.Planes.Add("XYZ")
+        ' A segment (what the stand-in intersects) at Z 3 across the first point's axis only.
+        Dim Edge As Esprit.Segment = Document.GetSegment(Document.GetPoint(-5, 0, 3), Document.GetPoint(5, 0, 3))
+        PTopOffsetStrategyFactory.Create(Document, PTop).OffsetPtop(Edge)
+        Assert.Equal({3.0, 0.0}, {PTop.Item(1).Z, PTop.Item(2).Z})
+    End Sub
+
 End Class

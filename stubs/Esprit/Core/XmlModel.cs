@@ -62,6 +62,7 @@ namespace Esprit
              .Where(p => p.GetIndexParameters().Length == 0 && p.GetGetMethod() != null
                          && !typeof(Application).IsAssignableFrom(p.PropertyType)
                          && !typeof(Document).IsAssignableFrom(p.PropertyType)
+                         && p.DeclaringType != typeof(EspritGeometryBase.ComGeoBase)
                          && p.GetCustomAttribute<NotSavedAttribute>() == null);
 
         private static void WriteValues(XElement el, object obj, int depth, Document doc)

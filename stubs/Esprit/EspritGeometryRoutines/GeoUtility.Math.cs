@@ -55,7 +55,8 @@ namespace EspritGeometryRoutines
             return angle < 0 ? angle + 2 * Math.PI : angle;
         }
 
-        /// <summary>The points where two elements meet; the stand-in intersects segments and unbounded lines.</summary>
+        /// <summary>The points where two elements meet; the stand-in intersects segments and unbounded lines
+        /// (geometry elements or document objects); other kinds (surfaces, solids) meet nothing here.</summary>
         public object Intersect(object element1, object element2)
         {
             var result = new List<ComPoint>();
@@ -87,6 +88,14 @@ namespace EspritGeometryRoutines
                 return true;
             }
             if (element is IComLine l) { point = l.Point; direction = l.Vector; return true; }
+            // A document's segments and lines are geometry objects too.
+            if (element is Esprit.Segment g)
+            {
+                point = new ComPoint(g.XStart, g.YStart, g.ZStart); bounded = true;
+                direction = new ComVector(g.XEnd - g.XStart, g.YEnd - g.YStart, g.ZEnd - g.ZStart);
+                return true;
+            }
+            if (element is Esprit.Line e) { point = new ComPoint(e.X, e.Y, e.Z); direction = new ComVector(e.Ux, e.Uy, e.Uz); return true; }
             return false;
         }
     }
