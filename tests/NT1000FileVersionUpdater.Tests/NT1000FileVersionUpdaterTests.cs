@@ -8,7 +8,7 @@ namespace NT1000FileVersionUpdater.Tests
 {
     /// <summary>
     /// The updater run by the host stand-in on a lathe document with a turret-mounted sub-spindle
-    /// whose turret has a B and an A axis, and one operation.
+    /// whose turret has a B and an A axis (or the axes a test gives), and one operation.
     /// </summary>
     public class NT1000FileVersionUpdaterTests
     {
