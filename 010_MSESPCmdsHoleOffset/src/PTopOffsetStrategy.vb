@@ -38,21 +38,26 @@ Public Class PTopOffsetStrategy
             Dim Line As Esprit.Line = CType(Reference, Esprit.Line)
             Dim Qx As Double = Line.X, Qy As Double = Line.Y, Qz As Double = Line.Z
             _NearestOnLine(Point, Line, Qx, Qy, Qz)
-            Distance = (Qx - Point.X) * _Ax + (Qy - Point.Y) * _Ay + (Qz - Point.Z) * _Az
+            Distance = _AlongAxis(Point, Qx, Qy, Qz)
             Return True
         ElseIf TypeOf Reference Is Esprit.Arc Then
             Dim Arc As Esprit.Arc = CType(Reference, Esprit.Arc)
-            Distance = (Arc.X - Point.X) * _Ax + (Arc.Y - Point.Y) * _Ay + (Arc.Z - Point.Z) * _Az
+            Distance = _AlongAxis(Point, Arc.X, Arc.Y, Arc.Z)
             Return True
         End If
         Dim Intersections() As EspritGeometry.ComPoint = Nothing
         If Not CallaNia.AnnexLibraries.EspritAnnex.GeometryUtilities.TryGetIntersections(_Document.GetLine(Point, _Ax, _Ay, _Az), Reference, Intersections) Then Return False
         Distance = Double.MaxValue
         For Each Intersection As EspritGeometry.ComPoint In Intersections
-            Dim D As Double = (Intersection.X - Point.X) * _Ax + (Intersection.Y - Point.Y) * _Ay + (Intersection.Z - Point.Z) * _Az
+            Dim D As Double = _AlongAxis(Point, Intersection.X, Intersection.Y, Intersection.Z)
             If Math.Abs(D) < Math.Abs(Distance) Then Distance = D
         Next
         Return True
+    End Function
+
+    ' The signed distance along the axis from Point to (X, Y, Z).
+    Private Function _AlongAxis(ByVal Point As Esprit.Point, ByVal X As Double, ByVal Y As Double, ByVal Z As Double) As Double
+        Return (X - Point.X) * _Ax + (Y - Point.Y) * _Ay + (Z - Point.Z) * _Az
     End Function
 
     ' The point of the line nearest the axis line through Point (the line's own point when the two
@@ -63,7 +68,7 @@ Public Class PTopOffsetStrategy
         Dim Denominator As Double = C - B * B
         If Denominator < 0.000000001 Then Return
         Dim Rx As Double = Line.X - Point.X, Ry As Double = Line.Y - Point.Y, Rz As Double = Line.Z - Point.Z
-        Dim D As Double = Rx * _Ax + Ry * _Ay + Rz * _Az
+        Dim D As Double = _AlongAxis(Point, Line.X, Line.Y, Line.Z)
         Dim E As Double = Rx * Line.Ux + Ry * Line.Uy + Rz * Line.Uz
         Dim T As Double = (B * D - E) / Denominator
         Qx = Line.X + T * Line.Ux

@@ -4,6 +4,8 @@
 using System;
 using System.Collections.Generic;
 using System.Linq;
+using EspritGeometry;
+using EspritGeometryRoutines;
 
 namespace Esprit
 {
@@ -33,20 +35,21 @@ namespace Esprit
         /// <summary>The document's plane whose W is the axis; a new one (at the origin, U from X or else Y) when none is.</summary>
         private Plane HolePlane(double x, double y, double z)
         {
-            double length = Math.Sqrt(x * x + y * y + z * z);
-            double[] w = { x / length, y / length, z / length };
-            var found = Owner.Planes.FirstOrDefault(p => Math.Abs(p.Wx - w[0]) < 1e-6 && Math.Abs(p.Wy - w[1]) < 1e-6 && Math.Abs(p.Wz - w[2]) < 1e-6);
+            var w = new ComVector(x, y, z);
+            w.Normalize();
+            var found = Owner.Planes.FirstOrDefault(p => w.IsSame(new ComVector(p.Wx, p.Wy, p.Wz)));
             if (found != null) return found;
             // U: the X axis (or the Y axis for a hole along X) without its part along W; V = W x U.
-            double[] u = Math.Abs(w[0]) > 0.9 ? new double[] { 0, 1, 0 } : new double[] { 1, 0, 0 };
-            double along = u[0] * w[0] + u[1] * w[1] + u[2] * w[2];
-            for (int i = 0; i < 3; i++) u[i] -= along * w[i];
-            double uLength = Math.Sqrt(u[0] * u[0] + u[1] * u[1] + u[2] * u[2]);
-            for (int i = 0; i < 3; i++) u[i] /= uLength;
+            var geo = new GeoUtility();
+            var u = Math.Abs(w.X) > 0.9 ? new ComVector(0, 1, 0) : new ComVector(1, 0, 0);
+            double along = geo.DotProduct(u, w);
+            u.SetXyz(u.X - along * w.X, u.Y - along * w.Y, u.Z - along * w.Z);
+            u.Normalize();
+            var v = geo.CrossProduct(w, u);
             var plane = Owner.Planes.Add("");
-            plane.Ux = u[0]; plane.Uy = u[1]; plane.Uz = u[2];
-            plane.Vx = w[1] * u[2] - w[2] * u[1]; plane.Vy = w[2] * u[0] - w[0] * u[2]; plane.Vz = w[0] * u[1] - w[1] * u[0];
-            plane.Wx = w[0]; plane.Wy = w[1]; plane.Wz = w[2];
+            plane.Ux = u.X; plane.Uy = u.Y; plane.Uz = u.Z;
+            plane.Vx = v.X; plane.Vy = v.Y; plane.Vz = v.Z;
+            plane.Wx = w.X; plane.Wy = w.Y; plane.Wz = w.Z;
             return plane;
         }
     }

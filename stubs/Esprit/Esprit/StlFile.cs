@@ -6,6 +6,8 @@ using System.Globalization;
 using System.IO;
 using System.Linq;
 using System.Text;
+using EspritGeometry;
+using EspritGeometryRoutines;
 
 namespace Esprit
 {
@@ -30,12 +32,10 @@ namespace Esprit
             var text = new StringBuilder("solid " + name + "\n");
             for (int i = 0; i + 8 < c.Count; i += 9)
             {
-                double ux = c[i + 3] - c[i], uy = c[i + 4] - c[i + 1], uz = c[i + 5] - c[i + 2];
-                double vx = c[i + 6] - c[i], vy = c[i + 7] - c[i + 1], vz = c[i + 8] - c[i + 2];
-                double nx = uy * vz - uz * vy, ny = uz * vx - ux * vz, nz = ux * vy - uy * vx;
-                double length = Math.Sqrt(nx * nx + ny * ny + nz * nz);
-                if (length > 0) { nx /= length; ny /= length; nz /= length; }
-                text.Append("  facet normal " + Format(new[] { nx, ny, nz }) + "\n    outer loop\n");
+                var n = new GeoUtility().CrossProduct(new ComVector(c[i + 3] - c[i], c[i + 4] - c[i + 1], c[i + 5] - c[i + 2]),
+                                                      new ComVector(c[i + 6] - c[i], c[i + 7] - c[i + 1], c[i + 8] - c[i + 2]));
+                if (n.Length > 0) n.Normalize();
+                text.Append("  facet normal " + Format(new[] { n.X, n.Y, n.Z }) + "\n    outer loop\n");
                 for (int k = i; k < i + 9; k += 3) text.Append("      vertex " + Format(c.Skip(k).Take(3)) + "\n");
                 text.Append("    endloop\n  endfacet\n");
             }
