@@ -56,8 +56,10 @@ namespace CallaNia.AnnexLibraries
 			int integer;
 			try
 			{
-				RegistryKey registryKey = Registry.LocalMachine.OpenSubKey(subKeyName);
-				integer = Conversions.ToInteger(registryKey.GetValue(LoadBehaviorValueName));
+				using (RegistryKey registryKey = Registry.LocalMachine.OpenSubKey(subKeyName))
+				{
+					integer = Conversions.ToInteger(registryKey.GetValue(LoadBehaviorValueName));
+				}
 			}
 			catch (Exception ex)
 			{
@@ -96,9 +98,10 @@ namespace CallaNia.AnnexLibraries
 		{
 			try
 			{
-				RegistryKey registryKey = Registry.LocalMachine.OpenSubKey(subKeyName, true);
-				registryKey.SetValue("LoadBehavior", (loadOnStartup ? 1 : 0));
-				registryKey = null;
+				using (RegistryKey registryKey = Registry.LocalMachine.OpenSubKey(subKeyName, true))
+				{
+					registryKey.SetValue("LoadBehavior", (loadOnStartup ? 1 : 0));
+				}
 			}
 			catch (Exception ex)
 			{
@@ -131,14 +134,17 @@ namespace CallaNia.AnnexLibraries
 			bool result;
 			if (LocalMachineKeyOpened(EspritAddInsKeyName, ref registryKey))
 			{
-				foreach (string a in registryKey.GetSubKeyNames())
+				using (registryKey)
 				{
-					// Matching ignores case, so "MyAddIn.Connect" matches a subkey
-					// "myaddin.connect".
-					if (string.Equals(addInName, a, StringComparison.OrdinalIgnoreCase))
+					foreach (string a in registryKey.GetSubKeyNames())
 					{
-						result = true;
-						return result;
+						// Matching ignores case, so "MyAddIn.Connect" matches a subkey
+						// "myaddin.connect".
+						if (string.Equals(addInName, a, StringComparison.OrdinalIgnoreCase))
+						{
+							result = true;
+							return result;
+						}
 					}
 				}
 			}
@@ -157,12 +163,15 @@ namespace CallaNia.AnnexLibraries
 			bool result;
 			if (LocalMachineKeyOpened(EspritAddInsKeyName, ref registryKey))
 			{
-				foreach (string a in registryKey.GetSubKeyNames())
+				using (registryKey)
 				{
-					if (string.Equals(addInName, a, StringComparison.OrdinalIgnoreCase))
+					foreach (string a in registryKey.GetSubKeyNames())
 					{
-						result = true;
-						return result;
+						if (string.Equals(addInName, a, StringComparison.OrdinalIgnoreCase))
+						{
+							result = true;
+							return result;
+						}
 					}
 				}
 			}
@@ -176,12 +185,15 @@ namespace CallaNia.AnnexLibraries
 			bool result;
 			if (LocalMachineKeyOpened(EspritExtensionsKeyName, ref registryKey))
 			{
-				foreach (string a in registryKey.GetSubKeyNames())
+				using (registryKey)
 				{
-					if (string.Equals(addInName, a, StringComparison.OrdinalIgnoreCase))
+					foreach (string a in registryKey.GetSubKeyNames())
 					{
-						result = true;
-						return result;
+						if (string.Equals(addInName, a, StringComparison.OrdinalIgnoreCase))
+						{
+							result = true;
+							return result;
+						}
 					}
 				}
 			}
@@ -335,15 +347,16 @@ namespace CallaNia.AnnexLibraries
 				UnregisterEspritExtension(addInName);
 				try
 				{
-					RegistryKey registryKey = Registry.LocalMachine.CreateSubKey(EspritAddInsKeyName + addInName);
-					if (string.IsNullOrEmpty(friendlyName))
+					using (RegistryKey registryKey = Registry.LocalMachine.CreateSubKey(EspritAddInsKeyName + addInName))
 					{
-						friendlyName = addInName;
+						if (string.IsNullOrEmpty(friendlyName))
+						{
+							friendlyName = addInName;
+						}
+						registryKey.SetValue("FriendlyName", friendlyName);
+						registryKey.SetValue("Description", (description != null) ? description : string.Empty);
+						registryKey.SetValue("LoadBehavior", (loadBehavior > 0) ? 1 : 0);
 					}
-					registryKey.SetValue("FriendlyName", friendlyName);
-					registryKey.SetValue("Description", (description != null) ? description : string.Empty);
-					registryKey.SetValue("LoadBehavior", (loadBehavior > 0) ? 1 : 0);
-					registryKey = null;
 					// Success is confirmed by reading back, not by the writes alone.
 					result = EspritAddInIsRegistered(addInName);
 				}
@@ -363,19 +376,20 @@ namespace CallaNia.AnnexLibraries
 			bool result;
 			try
 			{
-				RegistryKey registryKey = Registry.LocalMachine.CreateSubKey(EspritExtensionsKeyName + addInName);
-				// Empty values are skipped, so values already on an existing key are kept.
-				if (!string.IsNullOrEmpty(description))
+				using (RegistryKey registryKey = Registry.LocalMachine.CreateSubKey(EspritExtensionsKeyName + addInName))
 				{
-					registryKey.SetValue("Description", description);
+					// Empty values are skipped, so values already on an existing key are kept.
+					if (!string.IsNullOrEmpty(description))
+					{
+						registryKey.SetValue("Description", description);
+					}
+					if (!string.IsNullOrEmpty(friendlyName))
+					{
+						registryKey.SetValue("FriendlyName", friendlyName);
+					}
+					registryKey.SetValue("LoadBehavior", 1);
+					registryKey.SetValue("SupportBuild", 2);
 				}
-				if (!string.IsNullOrEmpty(friendlyName))
-				{
-					registryKey.SetValue("FriendlyName", friendlyName);
-				}
-				registryKey.SetValue("LoadBehavior", 1);
-				registryKey.SetValue("SupportBuild", 2);
-				registryKey = null;
 				result = EspritExtensionIsRegistered(addInName);
 			}
 			catch (Exception ex)
