@@ -76,7 +76,7 @@ Public Class ApplicationUtilitiesActive
         If Directory.Exists(Path.Combine(ActiveFileDirectory, subFolder)) = False Then
             ActiveFileDirectory = lConfiguration.GetFileDirectory(fileType)
         End If
-        Return ActiveFileDirectory
+        Return Path.Combine(ActiveFileDirectory, subFolder)
     End Function
     Public Shared Function GetFileLocation(ByVal fileType As EspritConstants.espFileType) As String
         Select Case fileType
