@@ -63,6 +63,15 @@ Public Class ComGeometryUtilities
         If (_ComZXYMatrix IsNot Nothing) Then
             Marshal.FinalReleaseComObject(_ComZXYMatrix)
         End If
+        If (_ComXYZMatrixInverse IsNot Nothing) Then
+            Marshal.FinalReleaseComObject(_ComXYZMatrixInverse)
+        End If
+        If (_ComYZXMatrixInverse IsNot Nothing) Then
+            Marshal.FinalReleaseComObject(_ComYZXMatrixInverse)
+        End If
+        If (_ComZXYMatrixInverse IsNot Nothing) Then
+            Marshal.FinalReleaseComObject(_ComZXYMatrixInverse)
+        End If
         If (_GeoUtility IsNot Nothing) Then
             Marshal.FinalReleaseComObject(_GeoUtility)
         End If
@@ -83,6 +92,9 @@ Public Class ComGeometryUtilities
         _ComXYZMatrix = Nothing
         _ComYZXMatrix = Nothing
         _ComZXYMatrix = Nothing
+        _ComXYZMatrixInverse = Nothing
+        _ComYZXMatrixInverse = Nothing
+        _ComZXYMatrixInverse = Nothing
         _GeoUtility = Nothing
     End Sub
 
@@ -2000,7 +2012,7 @@ Public Class ComGeometryUtilities
     ''' </returns>
     Public Shared Function GetComVector(vector As EspritGeometryBase.IComVector, multiplier As Double) As EspritGeometry.ComVector
         With vector
-            Return GetComVector(.X * multiplier, .Y * multiplier, .Z * multiplier, True)
+            Return GetComVector(.X * multiplier, .Y * multiplier, .Z * multiplier, False)
         End With
     End Function
     ''' <returns>
