@@ -910,7 +910,7 @@ Public Class CustomPropertyUtilities
     ''' TryGetKbmFeatureType looks inside the nested KBM_Properties collection instead.
     ''' </summary>
     Public Shared Function HasKbmFeatureType(customProperties As EspritProperties.ICustomProperties,
-                                             Optional ByVal returnCustomProperty As EspritProperties.CustomProperty = Nothing
+                                             Optional ByRef returnCustomProperty As EspritProperties.CustomProperty = Nothing
                                             ) As Boolean
 
         Return HasCustomProperty(customProperties,
@@ -919,7 +919,7 @@ Public Class CustomPropertyUtilities
                                 )
     End Function
     Public Shared Function HasKbmKey(customProperties As EspritProperties.ICustomProperties,
-                                     Optional ByVal returnCustomProperty As EspritProperties.CustomProperty = Nothing
+                                     Optional ByRef returnCustomProperty As EspritProperties.CustomProperty = Nothing
                                     ) As Boolean
         ' SingleOrDefault throws InvalidOperationException when more than one name starts with
         ' KBM_Key, and Cast throws if an item is not a CustomProperty.
@@ -988,7 +988,7 @@ Public Class CustomPropertyUtilities
 
                 With customProperty
                     If .VariableType = EspritConstants.espPropertyType.espCustomProperties Then
-                        SetVisibleAll(CCustomProperties(customProperty), visible)
+                        SetVisibleAll(CCustomProperties(customProperty), visible, True)
                     End If
                 End With
 
