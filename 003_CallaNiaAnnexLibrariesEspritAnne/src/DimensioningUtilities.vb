@@ -34,7 +34,8 @@ Public Class DimensioningUtilities
 			End If
 			If GraphicObjectUtilities.IsFeaturePtop(obj, featurePtop) Then
 				' A hole feature yields one dimension per point.
-				dimensions.AddRange(DimensioningUtilities.CreateCenterLineDimension(featurePtop, options))
+				Dim featureDimensions() As Esprit.Dimension = DimensioningUtilities.CreateCenterLineDimension(featurePtop, options)
+				If featureDimensions IsNot Nothing Then dimensions.AddRange(featureDimensions)
 				Continue For
 			End If
 		Next
