@@ -72,6 +72,10 @@ Public Class DocumentManager
         If _ActiveDocumentProperties IsNot Nothing Then Marshal.FinalReleaseComObject(_ActiveDocumentProperties)
         If _ActiveGraphicsCollection IsNot Nothing Then Marshal.FinalReleaseComObject(_ActiveGraphicsCollection)
         If _ActiveGroup IsNot Nothing Then Marshal.FinalReleaseComObject(_ActiveGroup)
+        If _ZAxis IsNot Nothing Then Marshal.FinalReleaseComObject(_ZAxis)
+        If _YAxis IsNot Nothing Then Marshal.FinalReleaseComObject(_YAxis)
+        If _XAxis IsNot Nothing Then Marshal.FinalReleaseComObject(_XAxis)
+        If _Origin IsNot Nothing Then Marshal.FinalReleaseComObject(_Origin)
         DocumentManagerBase.FinalReleaseComObjects()
     End Sub
 
@@ -80,6 +84,10 @@ Public Class DocumentManager
         _ActiveDocumentProperties = Nothing
         _ActiveGraphicsCollection = Nothing
         _ActiveGroup = Nothing
+        _ZAxis = Nothing
+        _YAxis = Nothing
+        _XAxis = Nothing
+        _Origin = Nothing
         DocumentManagerBase.NullifyComObjects()
     End Sub
 
