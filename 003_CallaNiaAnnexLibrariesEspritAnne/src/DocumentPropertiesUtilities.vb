@@ -162,10 +162,10 @@ Public Class DocumentPropertiesUtilities
 	''' <returns> int with the Requested field </returns>
 	Protected Shared Function LastSavedVersionInfo(fieldNumber As EspritVersionInformationFields) As Integer
 		' BuildLastSaved holds dot-separated fields in EspritVersionInformationFields order. A
-		' field beyond the string's length returns 0, the Integer default, and a non-numeric
-		' field makes CInt throw.
+		' field beyond the string's length or an empty field returns 0, the Integer default,
+		' and any other non-numeric field makes CInt throw.
 		Dim versionNumbers() As String = Split(EspritManager.DocumentProperties.BuildLastSaved, ".")
-		If (versionNumbers.Length > CInt(fieldNumber)) Then
+		If (versionNumbers.Length > CInt(fieldNumber)) AndAlso Not String.IsNullOrEmpty(versionNumbers(CInt(fieldNumber))) Then
 			Return CInt(versionNumbers(CInt(fieldNumber)))
 		End If
 	End Function

@@ -80,10 +80,10 @@ Public Class DocumentPropertiesUtilitiesActive
 
     Private Shared Function LastSavedVersionInfo(ByVal fieldNumber As EspritVersionInformationFields) As Integer
         ' BuildLastSaved is split on dots, and the enum value is used directly as the array
-        ' index. If the string has too few fields, the function returns 0 by default. The
-        ' chosen text field is converted to Integer on return.
+        ' index. If the string has too few fields or the field is empty, the function returns
+        ' 0 by default. The chosen text field is converted to Integer on return.
         Dim versionInfo() As String = Split(DocumentManager.ActiveDocumentProperties.BuildLastSaved, ".")
-        If versionInfo.Length > fieldNumber Then
+        If versionInfo.Length > fieldNumber AndAlso Not String.IsNullOrEmpty(versionInfo(fieldNumber)) Then
             Return versionInfo(fieldNumber)
         End If
     End Function
