@@ -82,7 +82,7 @@ Public Class DocumentPropertiesUtilities
 			' An unsaved document has no path and never counts as older.
 			If Not String.IsNullOrWhiteSpace(.DocumentProperties.Path) Then
 				With .Application
-					Return (DocumentPropertiesUtilities.LastSavedMajorVersion < .MajorVersion) OrElse (DocumentPropertiesUtilities.LastSavedBuildNumber < .BuildNumber)
+					Return (DocumentPropertiesUtilities.LastSavedMajorVersion < .MajorVersion) OrElse (DocumentPropertiesUtilities.LastSavedMajorVersion = .MajorVersion AndAlso DocumentPropertiesUtilities.LastSavedBuildNumber < .BuildNumber)
 				End With
 			End If
 		End With
@@ -96,7 +96,7 @@ Public Class DocumentPropertiesUtilities
 	Public Shared Function IsFromOlderVersion() As Boolean
 		With EspritManager.DocumentProperties
 			If Not String.IsNullOrWhiteSpace(.Path) Then
-				Return (DocumentPropertiesUtilities.LastSavedMajorVersion < EspritManager.Application.MajorVersion) OrElse (DocumentPropertiesUtilities.LastSavedMinorVersion < EspritManager.Application.MinorVersion)
+				Return (DocumentPropertiesUtilities.LastSavedMajorVersion < EspritManager.Application.MajorVersion) OrElse (DocumentPropertiesUtilities.LastSavedMajorVersion = EspritManager.Application.MajorVersion AndAlso DocumentPropertiesUtilities.LastSavedMinorVersion < EspritManager.Application.MinorVersion)
 			End If
 		End With
 		Return False

@@ -41,20 +41,22 @@ Public Class DocumentPropertiesUtilitiesActive
     Public Shared Function IsFromOlderBuild() As Boolean
         ' With a blank Path the If is skipped, and the function returns False by default.
         If Not String.IsNullOrWhiteSpace(DocumentManager.ActiveDocumentProperties.Path) Then
-            ' True when the saved major version or the saved build number is lower than that
-            ' of the running application.
+            ' True when the saved major version is lower than that of the running application,
+            ' or the major versions match and the saved build number is lower.
             Return (LastSavedMajorVersion() < ApplicationManagerBase.Application.MajorVersion) OrElse
-                   (LastSavedBuildNumber() < ApplicationManagerBase.Application.BuildNumber)
+                   (LastSavedMajorVersion() = ApplicationManagerBase.Application.MajorVersion AndAlso
+                    LastSavedBuildNumber() < ApplicationManagerBase.Application.BuildNumber)
         End If
     End Function
 
     Public Shared Function IsFromOlderVersion() As Boolean
         If Not String.IsNullOrWhiteSpace(DocumentManager.ActiveDocumentProperties.Path) Then
 
-            ' True when the saved major version or the saved minor version is lower than that
-            ' of the running application. A blank Path gives False.
+            ' True when the saved major version is lower than that of the running application,
+            ' or the major versions match and the saved minor version is lower. A blank Path gives False.
             Return (LastSavedMajorVersion() < ApplicationManagerBase.Application.MajorVersion) OrElse
-                   (LastSavedMinorVersion() < ApplicationManagerBase.Application.MinorVersion)
+                   (LastSavedMajorVersion() = ApplicationManagerBase.Application.MajorVersion AndAlso
+                    LastSavedMinorVersion() < ApplicationManagerBase.Application.MinorVersion)
         End If
     End Function
 
