@@ -274,7 +274,7 @@ Public Class DocumentUtilities
                 Return System.IO.Path.Combine(configDir, System.IO.Path.ChangeExtension(caption.Substring(startChar + 1), extension))
             End If
         Else
-            Return UtilityAnnex.PathNameUtilities.GetUniqueFileName(System.IO.Path.Combine(configDir, "ESPRIT"))
+            Return UtilityAnnex.PathNameUtilities.GetUniqueFileName(System.IO.Path.Combine(configDir, System.IO.Path.ChangeExtension("ESPRIT", extension)))
         End If
     End Function
 
@@ -321,7 +321,7 @@ Public Class DocumentUtilities
             Case EspritConstants.espGraphicObjectType.espPoint
                 document.MoveP0(DirectCast(newOrigin, Esprit.Point))
             Case EspritConstants.espGraphicObjectType.espPlane
-                With DirectCast(newOrigin, Esprit.WorkCoordinate).Plane
+                With DirectCast(newOrigin, Esprit.Plane)
                     ' The new origin is a point built from the plane's X, Y and Z.
                     document.MoveP0(document.GetPoint(.X, .Y, .Z))
                 End With
