@@ -98,8 +98,8 @@ Public MustInherit Class ICommand
 
     ''' <summary>
     ''' Computes _IsEnabled from the flags: without a document it is enabled only when not
-    ''' _IsDisableWithoutDocument; with one, the document's machining type (lathe: turning,
-    ''' turn-mill and router; mill: the others) must be enabled, a running simulation disables it
+    ''' _IsDisableWithoutDocument; with one, the document's machining type (lathe: turning
+    ''' and turn-mill; mill: the others) must be enabled, a running simulation disables it
     ''' when _IsDisabledOnSimulation, and a machine setup that is no ZaldaNo setup disables it when
     ''' _IsDisabledWithoutZaldaNoMachineSetup.
     ''' </summary>
@@ -110,7 +110,7 @@ Public MustInherit Class ICommand
             Return
         End If
         Select Case _Document.MachiningType
-            Case espMachiningType.espTurn, espMachiningType.espTurnMillComplete, espMachiningType.espRouter
+            Case espMachiningType.espTurn, espMachiningType.espTurnMillComplete
                 If Not _IsEnabledOnLatheMachining Then Return
             Case Else
                 If Not _IsEnabledOnMillMachining Then Return

@@ -1,7 +1,7 @@
 Imports EspritConstants
 
 ''' <summary>
-''' The document's machine setup: the lathe setup for lathe documents (turning, turn-mill, router),
+''' The document's machine setup: the lathe setup for lathe documents (turning, turn-mill),
 ''' the mill setup otherwise. A module, so callers that import the namespace may call its members
 ''' unqualified.
 ''' </summary>
@@ -51,7 +51,7 @@ Public Module MachineSetupUtilities
 
     Private Function _IsLathe(ByVal Document As Esprit.Document) As Boolean
         Select Case Document.MachiningType
-            Case espMachiningType.espTurn, espMachiningType.espTurnMillComplete, espMachiningType.espRouter
+            Case espMachiningType.espTurn, espMachiningType.espTurnMillComplete
                 Return True
             Case Else
                 Return False

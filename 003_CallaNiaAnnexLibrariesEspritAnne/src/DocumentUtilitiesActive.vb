@@ -104,8 +104,8 @@ Public Class DocumentUtilitiesActive
     ''' </returns>
     Public Shared Function IsLatheDocument() As Boolean
         Select Case DocumentManagerBase.ActiveDocument.MachiningType
-            ' Router documents count as lathe documents along with turning documents.
-            Case EspritConstants.espMachiningType.espTurn, EspritConstants.espMachiningType.espRouter
+            ' Only turning documents count as lathe documents.
+            Case EspritConstants.espMachiningType.espTurn
                 Return True
             Case Else
                 Return False
