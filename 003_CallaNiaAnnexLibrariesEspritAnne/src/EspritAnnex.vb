@@ -21,6 +21,11 @@ Public Class ConfigurationManager
   ''' The backing store for the ConfigurationManagerProperties property.
   ''' </summary>
   Private Shared myConfigurationManagerProperties As EspritProperties.CustomProperties
+
+  ''' <summary>
+  ''' The document custom properties that the cached container was found in or added to.
+  ''' </summary>
+  Private Shared myDocumentCustomProperties As EspritProperties.CustomProperties
 #End Region
 
 #Region " Private Properties "
@@ -31,11 +36,12 @@ Public Class ConfigurationManager
   ''' <value>An Esprit custom properties collection.</value>
   Private Shared ReadOnly Property ConfigurationManagerProperties As EspritProperties.CustomProperties
     Get
-      ' Cached in a shared field after the first access, so later calls reuse the container
-      ' found or created then. A new container is added only when the lookup reports none
+      ' Cached in a shared field, so later calls on the same document's properties reuse the
+      ' container found or created then. A new container is added only when the lookup reports none
       ' exists.
-      If myConfigurationManagerProperties Is Nothing Then
-        Dim customProperties As EspritProperties.CustomProperties = EspritManager.DocumentCustomProperties
+      Dim customProperties As EspritProperties.CustomProperties = EspritManager.DocumentCustomProperties
+      If myConfigurationManagerProperties Is Nothing OrElse customProperties IsNot myDocumentCustomProperties Then
+        myDocumentCustomProperties = customProperties
         If Not CustomPropertyUtilities.HasCustomProperties(customProperties, ConfigurationManagerPropertiesName, myConfigurationManagerProperties) Then
           myConfigurationManagerProperties = CustomPropertyUtilities.AddCustomProperties(customProperties, ConfigurationManagerPropertiesName, False, True, Nothing, Nothing)
         End If
@@ -43,6 +49,13 @@ Public Class ConfigurationManager
       Return myConfigurationManagerProperties
     End Get
   End Property
+
+  ''' <summary>
+  ''' Determines whether a list holds a name, ignoring letter case.
+  ''' </summary>
+  Private Shared Function ContainsName(ByVal names As List(Of String), ByVal name As String) As Boolean
+    Return names.Exists(Function(n) String.Equals(n, name, StringComparison.OrdinalIgnoreCase))
+  End Function
 #End Region
 
 #Region " Public Methods "
@@ -86,15 +99,15 @@ Public Class ConfigurationManager
   Public Shared Function GetUniqueConfigurationName(ByVal baseName As String) As String
     Dim returnName As String
     Dim configNames As List(Of String) = GetSavedConfigurationNames()
-    ' List.Contains uses the default string equality, an exact case-sensitive match.
-    If configNames.Contains(baseName) Then
+    ' Names are compared without regard to letter case.
+    If ContainsName(configNames, baseName) Then
       Dim suffix As Integer = 0
       ' Suffixes start at 1 with no separator: with "Setup" and "Setup1" already saved, the
       ' result is "Setup2".
       Do
         suffix += 1
         returnName = baseName & suffix
-      Loop While configNames.Contains(returnName) ' keep looping until a unique name is found
+      Loop While ContainsName(configNames, returnName) ' keep looping until a unique name is found
     Else
       returnName = baseName
     End If
@@ -161,7 +174,7 @@ Public Class ConfigurationManager
   ''' </summary>
   ''' <param name="configurationName">The name of the saved configuration. String is not case sensitive.</param>
   Public Shared Function SavedConfigurationExists(ByVal configurationName As String) As Boolean
-    Return GetSavedConfigurationNames().Contains(configurationName)
+    Return ContainsName(GetSavedConfigurationNames(), configurationName)
   End Function
 
   ''' <summary>

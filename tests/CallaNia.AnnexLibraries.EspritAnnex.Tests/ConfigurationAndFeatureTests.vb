@@ -43,6 +43,23 @@ Public Class ConfigurationAndFeatureTests
         Assert.Equal({"Setup"}, ConfigurationManager.GetSavedConfigurationNames())
     End Sub
 
+    <Fact>
+    Public Sub SavedConfigurationNamesIgnoreCase()
+        OpenDocumentWithTwoOperations()
+        ConfigurationManager.SaveConfiguration("Setup")
+        Assert.True(ConfigurationManager.SavedConfigurationExists("SETUP"))
+        Assert.Equal("setup1", ConfigurationManager.SaveConfiguration("setup", True).Name)
+        Assert.Equal({"Setup", "setup1"}, ConfigurationManager.GetSavedConfigurationNames())
+    End Sub
+
+    <Fact>
+    Public Sub SavedConfigurationsBelongToTheOpenDocument()
+        OpenDocumentWithTwoOperations()
+        ConfigurationManager.SaveConfiguration("First")
+        OpenDocumentWithTwoOperations()
+        Assert.Empty(ConfigurationManager.GetSavedConfigurationNames())
+    End Sub
+
     <Theory>
     <InlineData(3, 3)>
     <InlineData(-1, 5)>
