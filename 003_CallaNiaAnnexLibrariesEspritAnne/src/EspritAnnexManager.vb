@@ -204,7 +204,7 @@ Partial Public NotInheritable Class EspritAnnexManager
         ' True only when the last save is at least one whole minute after the recorded time. For
         ' example, recorded at 10:00 and saved at 10:05 gives 5, so true; saved at 10:00 gives 0,
         ' so false.
-        OriginalKeysNeedRecording = DateDiff(DateInterval.Minute, CDate(lastRecorded.Value), CDate(CType(CType(Document, Esprit.IDualDocument).DocumentProperties, Esprit.IDocumentProperties).DateLastSaved)) > 0 'the document is newer than this class type
+        OriginalKeysNeedRecording = DateDiff(DateInterval.Minute, Date.Parse(CStr(lastRecorded.Value), System.Globalization.CultureInfo.InvariantCulture), CDate(CType(CType(Document, Esprit.IDualDocument).DocumentProperties, Esprit.IDocumentProperties).DateLastSaved)) > 0 'the document is newer than this class type
       Catch ex As Exception
         ' An unreadable stored date, or a missing document, skips recording rather than failing.
         OriginalKeysNeedRecording = False 'just assume the data is bad and don't do anything
