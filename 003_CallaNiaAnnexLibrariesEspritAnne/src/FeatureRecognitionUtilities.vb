@@ -50,11 +50,15 @@ Public Class FeatureRecognitionUtilities
     Public Shared Function TryCreateParametricCurvesAt(ByVal faceOrSurface As Object, ByVal direction As EspritConstants.espParametricCuttingDirection, ByVal percent As Double, ByRef returnCurves As IEnumerable(Of EspritGeometryBase.IComCurve)) As Boolean
         Dim fa As EspritComBase.ComFaults = New EspritComBase.ComFaultsClass()
         Try
-            ' Where is lazy. The Length > 0 filter runs only when the caller enumerates the
-            ' result, and so does any exception from reading Length, which is outside this Try.
-            returnCurves = EspritManager.FeatureRecognition.CreateSurfaceCurveByParametric(faceOrSurface, EspritConstants.espCurveFromSurfaceType.espCurveFromParametricCuttingShape, direction, percent, fa).Cast(Of EspritGeometryBase.IComCurve)().Where(Function(item) item.Length > 0)
-            ' A query built by Where is never Nothing, so reaching this line returns True even
-            ' when every curve is filtered out. The caller's Any is where emptiness shows.
+            ' The Length > 0 filter runs here, inside this Try. Zero-length curves are deleted
+            ' from the document and only the remaining curves are returned.
+            Dim kept As New List(Of EspritGeometryBase.IComCurve)
+            For Each item As EspritGeometryBase.IComCurve In EspritManager.FeatureRecognition.CreateSurfaceCurveByParametric(faceOrSurface, EspritConstants.espCurveFromSurfaceType.espCurveFromParametricCuttingShape, direction, percent, fa).Cast(Of EspritGeometryBase.IComCurve)()
+                If item.Length > 0 Then kept.Add(item) Else item.DeleteObject()
+            Next
+            returnCurves = kept
+            ' The list is never Nothing, so reaching this line returns True even when every
+            ' curve is filtered out. The caller's Any is where emptiness shows.
             Return returnCurves IsNot Nothing
         Catch ex As Exception
             Return False
@@ -103,7 +107,7 @@ Public Class FeatureRecognitionUtilities
         ' 99.99999, so the far edge is not sampled with that step.
         For step0 As Double = startPercent.Value To endPercent.Value Step stepPercent
             Dim currentCurves As IEnumerable(Of EspritGeometryBase.IComCurve) = Nothing
-            ' AddRange enumerates the query, so the zero-length filter runs here. A percentage
+            ' TryCreateParametricCurvesAt has already dropped the zero-length curves. A percentage
             ' that fails is skipped and the loop goes on to the next one.
             If TryCreateParametricCurvesAt(faceOrSurface, direction, step0, currentCurves) Then returnCurves.AddRange(currentCurves)
         Next
@@ -161,6 +165,7 @@ Public Class FeatureRecognitionUtilities
             ' branch is reached. Element 0 holds direction 1 and element 1 holds direction 2.
             Return returnCurves(0) IsNot Nothing AndAlso returnCurves(1) IsNot Nothing
         End If
+        If u IsNot Nothing Then u.ForEach(Sub(item) item.DeleteObject())
         Return False
     End Function
     ''' <summary>
@@ -184,6 +189,7 @@ Public Class FeatureRecognitionUtilities
             returnCurves = {u, v}
             Return returnCurves(0) IsNot Nothing AndAlso returnCurves(1) IsNot Nothing
         End If
+        If u IsNot Nothing Then u.ForEach(Sub(item) item.DeleteObject())
         Return False
     End Function
     ''' <summary>
@@ -204,6 +210,7 @@ Public Class FeatureRecognitionUtilities
             returnCurves = {u, v}
             Return returnCurves(0) IsNot Nothing AndAlso returnCurves(1) IsNot Nothing
         End If
+        If u IsNot Nothing Then u.ForEach(Sub(item) item.DeleteObject())
         Return False
     End Function
     ''' <summary>
@@ -226,6 +233,7 @@ Public Class FeatureRecognitionUtilities
             returnCurves = {u, v}
             Return returnCurves(0) IsNot Nothing AndAlso returnCurves(1) IsNot Nothing
         End If
+        If u IsNot Nothing Then u.ForEach(Sub(item) item.DeleteObject())
         Return False
     End Function
     ''' <summary>

@@ -6,5 +6,7 @@ namespace EspritGeometryBase
 {
     public partial class ComGeoBounded : ComGeoBase
     {
+        /// <summary>A curve made here is held by no document, so deleting it leaves nothing to remove.</summary>
+        public void DeleteObject() { }
     }
 }

@@ -8,5 +8,6 @@ namespace EspritGeometryBase
         IComPoint SnapPoint(geoSnapType snap);
         double Length { get; }
         ComGeoBase Clone();
+        void DeleteObject();
     }
 }
