@@ -227,6 +227,7 @@ Public Class FeatureShapesUtilities
 
         height = Math.Abs(height)
         length = Math.Abs(length)
+        filletRadius = Math.Abs(filletRadius)
         ' Each side must fit two fillets. A height or length equal to twice filletRadius
         ' passes and leaves zero-length straight sides on that pair.
         Dim dblRadOnePos As Double = 2.0R * filletRadius
