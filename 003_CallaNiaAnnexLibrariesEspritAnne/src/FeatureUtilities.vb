@@ -763,12 +763,15 @@ Public Class FeatureUtilities
       ' are skipped because "x" and "" are not numeric.
       If fc.Name.Length >= featureNameLength AndAlso String.Equals(baseName, fc.Name.Substring(0, featureNameLength), comparison) Then
         Dim numberString As String = fc.Name.Substring(featureNameLength)
-        ' IsNumeric also accepts forms such as "2.6", which CInt rounds to 3, and digit strings
-        ' beyond Int32 range, which make CInt throw OverflowException.
+        ' IsNumeric also accepts forms such as "2.6", which CInt rounds to 3. Digit strings
+        ' beyond Int32 range, or with no next Int32, are skipped.
         If IsNumeric(numberString) Then
-          Dim theNumber As Integer = CInt(numberString)
-          If theNumber > highestNumberInNames Then
-            highestNumberInNames = theNumber
+          Dim roundedNumber As Double = Math.Round(CDbl(numberString))
+          If roundedNumber >= Integer.MinValue AndAlso roundedNumber < Integer.MaxValue Then
+            Dim theNumber As Integer = CInt(roundedNumber)
+            If theNumber > highestNumberInNames Then
+              highestNumberInNames = theNumber
+            End If
           End If
         End If
       End If

@@ -61,12 +61,15 @@ Public Class FeatureUtilitiesActive
             If docFeatureChain.Name.Length >= length AndAlso
                String.Equals(baseName, docFeatureChain.Name.Substring(0, length), useComparison) Then
                 Dim suffixString As String = docFeatureChain.Name.Substring(length)
-                ' IsNumeric also accepts forms such as "2.5", which CInt rounds. For a value
-                ' beyond the Integer range, CInt throws OverflowException.
+                ' IsNumeric also accepts forms such as "2.5", which CInt rounds. A value
+                ' beyond the Integer range, or one with no next Integer, is skipped.
                 If IsNumeric(suffixString) Then
-                    Dim suffixNumber As Integer = CInt(suffixString)
-                    If suffixNumber > suffix Then
-                        suffix = suffixNumber
+                    Dim roundedValue As Double = Math.Round(CDbl(suffixString))
+                    If roundedValue >= Integer.MinValue AndAlso roundedValue < Integer.MaxValue Then
+                        Dim suffixNumber As Integer = CInt(roundedValue)
+                        If suffixNumber > suffix Then
+                            suffix = suffixNumber
+                        End If
                     End If
                 End If
             End If
