@@ -698,9 +698,11 @@ Public Class ComGeometryUtilities
         ' removes the whole batch.
         With EspritManager.Document
             .OpenUndoTransaction()
-            Dim graphicObjects As IEnumerable(Of Esprit.IGraphicObject) = ComGeometryUtilities.AddGeometry(comGeoBaseList)
-            .CloseUndoTransaction(True)
-            Return graphicObjects
+            Try
+                Return ComGeometryUtilities.AddGeometry(comGeoBaseList)
+            Finally
+                .CloseUndoTransaction(True)
+            End Try
         End With
     End Function
 

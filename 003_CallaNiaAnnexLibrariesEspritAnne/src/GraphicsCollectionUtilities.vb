@@ -51,10 +51,14 @@ Public Class GraphicsCollectionUtilities
         ' The transaction is opened before AddElements, so every element added by this one call is
         ' undone as a single step.
         EspritManager.Document.OpenUndoTransaction()
-        Dim geometry As Array = EspritManager.GraphicsCollection.AddElements(comGeoBase.ToArray)
-        ' The transaction is closed before the cast below, so converting the result is not part of
-        ' the undo step.
-        EspritManager.Document.CloseUndoTransaction(True)
+        Dim geometry As Array = Nothing
+        Try
+            geometry = EspritManager.GraphicsCollection.AddElements(comGeoBase.ToArray)
+        Finally
+            ' The transaction is closed before the cast below, so converting the result is not part of
+            ' the undo step.
+            EspritManager.Document.CloseUndoTransaction(True)
+        End Try
         Return AttributesUtilities.CheckAttributes(geometry.Cast(Of Esprit.GraphicObject).ToArray)
     End Function
 
@@ -526,9 +530,8 @@ Public Class GraphicsCollectionUtilities
             For Each solid As Esprit.Solid In EspritManager.Document.Solids
                 returnSolid = solid
                 returnSolidBody = solid.SolidBody
-                ' A solid whose SolidBody is Nothing raises here, and the catch returns False
-                ' without looking at the remaining solids.
-                If returnSolidBody.Tag = solidBodyTag Then Return True
+                ' A solid whose SolidBody is Nothing is skipped and the scan goes on.
+                If returnSolidBody IsNot Nothing AndAlso returnSolidBody.Tag = solidBodyTag Then Return True
             Next
             ' Leaving the loop without a match returns the Function default of False.
             returnSolidBody = Nothing

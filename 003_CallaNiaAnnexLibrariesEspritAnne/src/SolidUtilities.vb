@@ -116,7 +116,7 @@ Public Class SolidUtilities
         ' Returns Nothing when the entity has no solid body parent or when no solid in the
         ' document carries the same Tag.
         Return If(SolidEntityUtilities.HasSolidBodyParent(solidEntity, solidBody), _
-                  EspritManager.Document.Solids.Cast(Of Esprit.Solid)().FirstOrDefault(Function(solid) solidBody.Tag = GetSolidBody(solid).Tag), _
+                  EspritManager.Document.Solids.Cast(Of Esprit.Solid)().FirstOrDefault(Function(solid) GetSolidBody(solid) IsNot Nothing AndAlso solidBody.Tag = GetSolidBody(solid).Tag), _
                   Nothing)
 
     End Function
@@ -146,7 +146,7 @@ Public Class SolidUtilities
         For Each solid As Esprit.Solid In EspritManager.Document.Solids
             'Can't get GetHashCode to work for these objects,
             'so use the solid body tag for compare.
-            If solidBody.Tag = GetSolidBody(solid).Tag Then
+            If GetSolidBody(solid) IsNot Nothing AndAlso solidBody.Tag = GetSolidBody(solid).Tag Then
                 Return solid
             End If
         Next solid
