@@ -105,6 +105,13 @@ Partial Public MustInherit Class GraphicsSelectorBase
     Public Sub Reset()
         ' Assigning Nothing to a WithEvents field detaches its handlers, so no further OnAdd,
         ' OnRemove or OnAbort reaches this selector.
+        If selectionSet IsNot Nothing Then
+            Me.Enabled = False
+            Try
+                document.SelectionSets.Remove(selectionSet.Name)
+            Catch ex As Exception
+            End Try
+        End If
         selectionSet = Nothing
     End Sub
 
