@@ -710,13 +710,13 @@ Public Class GroupUtilities
 #Region " Modifiers..."
 
     ''' <summary>
-    ''' Removes all grouped items.
+    ''' Clears the group and groups its items again.
     ''' </summary>
     Public Shared Sub ResetGroup()
         Dim objList = New System.Collections.Generic.List(Of Object)
         Dim objGroup As Esprit.Group = EspritManager.Group
         For n As Integer = 1 To objGroup.Count
-            objList.Add(n)
+            objList.Add(objGroup.Item(n))
         Next n
 
         objGroup.Clear()
