@@ -91,7 +91,7 @@ Public Class MenuUtilities
         With menu
             ' A separator is added only when the last item is not already one, so repeated calls
             ' leave a single trailing separator.
-            If .Item(.Count).Type <> espMenuItemType.espSeparator Then
+            If .Count = 0 OrElse .Item(.Count).Type <> espMenuItemType.espSeparator Then
                 .Add(espMenuItemType.espSeparator)
             End If
         End With
@@ -307,7 +307,7 @@ Public Class MenuUtilities
             ' Removes trailing separators one at a time until the last item is not a separator.
             ' The Count = 0 check after each removal ends the loop on a menu made only of
             ' separators.
-            Do
+            Do While .Count > 0
                 If .Item(.Count).Type = espMenuItemType.espSeparator Then
                     .Remove(.Count)
                 Else
