@@ -50,11 +50,11 @@ Public Class OperationUtilities
                                       angleDimensionRemainder
                                       ) < tolerance.Value
         ' When recalculating, the whole turns are dropped. toAngle2 becomes fromAngle1, and the
-        ' leftover radians are added back only when the result is True.
+        ' leftover radians are added back only when the result is False.
         If recalculateAngle2 Then
             toAngle2 = fromAngle1
             ' This reads the result just assigned through the function name.
-            If AngleTravelIsEvenPiMultiple Then
+            If Not AngleTravelIsEvenPiMultiple Then
                 toAngle2 += angleDimensionRemainder * _
                                     (
                                     2.0 * System.Math.PI
