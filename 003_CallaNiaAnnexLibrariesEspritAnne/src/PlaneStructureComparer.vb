@@ -53,6 +53,7 @@ Public NotInheritable Class PlaneStructureEqualityComparer
     End Function
 
     Public Overrides Function GetHashCode(ByVal planeStructure As ESPPLANE) As Integer
-        Return planeStructure.GetHashCode()
+        ' Planes equal within tolerance may differ in every component, so only a constant hash agrees with Equals.
+        Return 0
     End Function
 End Class
