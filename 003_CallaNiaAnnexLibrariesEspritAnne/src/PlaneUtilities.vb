@@ -1151,7 +1151,7 @@ Public Class PlaneUtilities
 
 		' W is normal to the two edge directions, so U x W order fixes which side W faces:
 		' swapping point2 and point3 flips W.
-		vector(2) = CType(geoUtil.CrossProduct(vector(0), vector(1)), Geo.ComVector)
+		vector(2) = CType(ComGeometryUtilities.CrossProduct(vector(0), vector(1), True), Geo.ComVector)
 		' V is rebuilt as W x U so it is perpendicular to U even when point3 is not at a right
 		' angle to point1-point2. With collinear points the first cross product has zero length
 		' and no frame can be formed.
