@@ -101,9 +101,9 @@ Public Class RibbonUtilities
         Dim button As IRibbonButton
         Dim icon As Icon
 
-        ' Icon.FromHandle does not take ownership of the handle made by GetHicon. Disposing the
-        ' Icon leaves that handle allocated.
-        icon = Icon.FromHandle(iconBitmap.GetHicon)
+        ' Icon.FromHandle does not take ownership of the handle made by GetHicon, so the icon
+        ' used is a copy and that handle is destroyed once the copy is made.
+        icon = IconFromBitmap(iconBitmap)
         button = ribbonItems.AddButton(key, caption, largeButton, icon)
 
         Return button
@@ -135,8 +135,23 @@ Public Class RibbonUtilities
     Public Shared Function CreateButtonInfo(ByVal key As String, ByVal iconBitmap As Bitmap, Optional ByVal caption As String = Nothing) As RibbonButtonInfo
         Dim icon As Icon
 
-        icon = Icon.FromHandle(iconBitmap.GetHicon)
+        icon = IconFromBitmap(iconBitmap)
         Return CreateButtonInfo(key, icon, caption)
+    End Function
+
+    <System.Runtime.InteropServices.DllImport("user32.dll")>
+    Private Shared Function DestroyIcon(ByVal hIcon As IntPtr) As Boolean
+    End Function
+
+    Private Shared Function IconFromBitmap(ByVal iconBitmap As Bitmap) As Icon
+        Dim hIcon As IntPtr = iconBitmap.GetHicon
+        Try
+            Using handleIcon As Icon = Icon.FromHandle(hIcon)
+                Return DirectCast(handleIcon.Clone(), Icon)
+            End Using
+        Finally
+            DestroyIcon(hIcon)
+        End Try
     End Function
 
     ''' <summary>
