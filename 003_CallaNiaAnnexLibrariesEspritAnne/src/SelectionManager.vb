@@ -666,6 +666,7 @@ Public Class SelectionManager
         ' Renaming does nothing unless a live selection set named oldName exists in the
         ' document.
         If SelectionSetUtilities.SelectionSetExists(DocumentManagerBase.ActiveDocument, oldName, selectionSet) Then
+            CustomPropertyUtilities.RemoveCustomProperty(SelectionManagerProperties, oldName)
             ReplaceSavedSelection(newName, selectionSet)
         End If
     End Sub
