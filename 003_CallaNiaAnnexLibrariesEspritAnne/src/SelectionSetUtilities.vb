@@ -125,11 +125,12 @@ Public Class SelectionSetUtilities
     End Function
 
     Public Shared Function GetSelectionSet() As SelectionSet
+        Dim name As String = System.Guid.NewGuid.ToString()
         Try
-            ' A GUID name makes a clash unlikely. If Add still throws, it tries again with a
-            ' new GUID.
-            Return EspritManager.Document.SelectionSets.Add(System.Guid.NewGuid.ToString())
-        Catch ex As Exception
+            ' A GUID name makes a clash unlikely. If Add still throws because the name is
+            ' taken, it tries again with a new GUID.
+            Return EspritManager.Document.SelectionSets.Add(name)
+        Catch ex As Exception When SelectionSetExists(name)
             Return GetSelectionSet()
         End Try
     End Function
