@@ -121,7 +121,7 @@ Public Class SelectionsManager
 
                         If groupName.StartsWith(oldGroupsActiveGroupNamePrefix) AndAlso
                            Integer.TryParse(csvItems(1), groupCount) AndAlso groupCount > 0 Then
-                            decodedOldGroupsActiveFeaturesString = GetGroupMembers(index, groupCount, oldGroupsArray)
+                            decodedOldGroupsActiveFeaturesString = GetGroupMembers(index, groupCount, oldGroupsArray)?.Substring(1)
 
                             ' Only one active group is written to the Groups.csv file, so no need to look farther.
                             Exit Do
@@ -310,6 +310,7 @@ Public Class SelectionsManager
             End If
         End If
 
+        Dim selectionSaved As Boolean = allowReplace OrElse Not SavedSelections.ContainsKey(selectionName)
         With selectionSetToSave.Cast(Of Object)()
             Dim selection As Array = .ToArray
 
@@ -330,7 +331,7 @@ Public Class SelectionsManager
             ' SavedSelections was read just above, so the cache dictionary already exists here and
             ' the Else branch can add to it.
             If selectionObjects?.ContainsKey(selectionName) Then
-                If allowReplace Then
+                If selectionSaved Then
                     ' Each ToArray call builds a new array, so the cached array survives the
                     ' removal of the selection set below.
                     selectionObjects(selectionName) = CType(.ToArray, System.Array)
@@ -342,7 +343,7 @@ Public Class SelectionsManager
 
         SelectionSetUtilities.RemoveSelectionSet(selectionSetToSave)
 
-        Return Nothing
+        Return selectionSaved
     End Function
 
     Public Shared Function SaveSelection(ByVal selectionName As String,
