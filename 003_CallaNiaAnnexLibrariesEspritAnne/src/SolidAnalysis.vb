@@ -395,6 +395,7 @@ Partial Public Class SolidAnalysis
                     Else
                         With FaceLimits
                             _Normal = SolidSurface.NormalAlong(.U.Average, .V.Average)
+                            If Not SameSenseAsSurface Then _Normal.Reverse()
                         End With
                     End If
                 End If
@@ -460,10 +461,10 @@ Partial Public Class SolidAnalysis
                 _LongitudeArcs = .LongitudeArcs
                 _LongitudeArcsAtExtremities = .LongitudeArcsAtExtremities
                 _SurfaceType = .SurfaceType
-                ' Reading .IsNormalOut evaluates and caches it on the source using the source's
-                ' own setting. This copy starts with the value already set, and its getter will
-                ' not recompute it.
-                _IsNormalOut = .IsNormalOut
+                ' With the latitude test, reading .IsNormalOut evaluates and caches it on the
+                ' source, and this copy starts with that value. Otherwise this copy's getter
+                ' computes it with its own setting.
+                If determineIsNormalOutByLatitude Then _IsNormalOut = .IsNormalOut
             End With
         End Sub
 
@@ -701,8 +702,8 @@ Partial Public Class SolidAnalysis
         ''' <summary>
         ''' Samples a 3x3 grid and fits an arc through each row of constant U. If AreAllCoincident
         ''' accepts those three arcs, the axis is taken along U; otherwise the rows of constant V
-        ''' are tried. Falling off the end returns False. Cylinder passes (True, False), cone
-        ''' (False, False) and sphere (True, True); torus also asks for longitude extremes.
+        ''' are tried. Falling off the end returns False. Cylinder and cone pass (True, False) and
+        ''' sphere (True, True); torus also asks for longitude extremes.
         ''' </summary>
         Protected Shared Function IsRevolved(ByVal solidFace As SolidFace, ByRef returnRevolvedFaceData As FaceRevolvedData, ByVal createArcsAtLatitudeExtremes As Boolean, Optional ByVal createArcsBothDirections As Boolean = False, Optional ByVal createArcsAtLongitudeExtremes As Boolean = False) As Boolean
 
@@ -915,14 +916,14 @@ Partial Public Class SolidAnalysis
         End Function
 
         ''' <summary>
-        ''' Reuses supplied revolved data. Otherwise it samples with the latitude arcs left at the
-        ''' 1/3 and 2/3 points.
+        ''' Reuses supplied revolved data. Otherwise it samples with the outer latitude arcs moved
+        ''' to the parameter limits.
         ''' </summary>
         Public Overloads Shared Function TryGetFaceData(ByVal solidFace As SolidFace, ByRef returnFaceConeData As FaceConeData, ByRef revolvedFaceData As FaceRevolvedData) As Boolean
             If revolvedFaceData IsNot Nothing Then
                 Return IsCone(revolvedFaceData, returnFaceConeData)
             Else
-                If IsRevolved(solidFace, revolvedFaceData, False, False) Then
+                If IsRevolved(solidFace, revolvedFaceData, True, False) Then
                     If solidFace.SolidSurface.SurfaceType = geoSurfaceCone Then
                         returnFaceConeData = New FaceConeData(revolvedFaceData)
                         Return True
@@ -1203,7 +1204,9 @@ Partial Public Class SolidAnalysis
 
             End If
             ' The maximum handed on is BoundingBoxDiameter, not MaximumTorusDiameter.
-            revolvedFaceData.SetMaxMinDiameter(BoundingBoxDiameter, _MinimumTorusDiameter)
+            _MaximumDiameter = BoundingBoxDiameter
+            _MinimumDiameter = _MinimumTorusDiameter
+            revolvedFaceData.SetMaxMinDiameter(_MaximumDiameter, _MinimumDiameter)
         End Sub
 
         <Browsable(False)> _
