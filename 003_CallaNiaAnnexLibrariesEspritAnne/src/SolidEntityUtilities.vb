@@ -474,13 +474,18 @@ Partial Public Class SolidEntityUtilities
 						
 						' Having removed a vertex from the list, adjust the
 						' extremity values recorded for the preceding edges
-						' to counter the left-shift of the vertices that
-						' follow.
+						' by the end of each edge that matched the removed
+						' vertex.
 						For adjustmentIndex As Integer = edgeIndex - 1 To 0 Step -1
-							' A removed vertex weighs its former index plus one. Index 0
-							' weighs 1 and index 1 weighs 2, so removing the vertex at index 1
-							' turns an earlier 3 into 1, and removing index 0 turns it into 2.
-							returnExtremityValues(adjustmentIndex) -= commonVertexIndex + 1
+							' A removed vertex weighs 1 when it matched the first end of that
+							' edge and 2 when it matched the second, as recorded above.
+							Dim adjustmentExtremities As EspritGeometryBase.IComPoint() = ComGeometryUtilities.GetExtremityPoints(CType(CType(solidEdges.ElementAtOrDefault(adjustmentIndex), EspritSolids.ISolidEdge).EdgeGeometry, EspritGeometryBase.ComGeoBounded))
+							
+							If commonVertex.IsSame(adjustmentExtremities(0)) Then
+								returnExtremityValues(adjustmentIndex) -= 1
+							ElseIf commonVertex.IsSame(adjustmentExtremities(1)) Then
+								returnExtremityValues(adjustmentIndex) -= 2
+							End If
 						Next
 					End If
 				Next
