@@ -392,9 +392,9 @@ Public Class SolidUtilitiesActive
     ''' <param name="solidBody">A solid body object.</param>
     ''' <returns>A string containing the solid key.</returns>
     Public Shared Function GetSolidKey(solidBody As EspritSolids.ISolidBody) As String
-        ' Unlike the ISolidEntity overload, this one makes no check for a missing solid before
-        ' reading Key.
-        Return GetSolid(solidBody).Key
+        ' Like the ISolidEntity overload, a missing solid gives an empty string.
+        Dim solid As Esprit.Solid = GetSolid(solidBody)
+        Return If(solid Is Nothing, String.Empty, solid.Key)
     End Function
     ''' <summary>
     ''' Retrieves the key for the corresponding solid body.

@@ -162,9 +162,9 @@ Public Class SolidUtilities
     ''' <param name="solidBody">The solid body.</param>
     ''' <returns>The solid body key; or an empty string if not found.</returns>
     Public Shared Function GetSolidKey(solidBody As EspritSolids.ISolidBody) As String
-        ' Precondition: solidBody must belong to a solid in the active document, since GetSolid
-        ' returns Nothing otherwise.
-        Return GetSolid(solidBody).Key
+        ' GetSolid returns Nothing when solidBody belongs to no solid in the active document.
+        Dim solid As Esprit.Solid = GetSolid(solidBody)
+        Return If(solid Is Nothing, String.Empty, solid.Key)
     End Function
 
 #End Region ' GetSolid(ISolidBody)
