@@ -252,10 +252,11 @@ Public Class SortUtilities
     ' Rejects a zero or negative band width before any item is built or sorted.
     If radialBandWidth <= 0 Then Throw New ArgumentException("radialBandWidth must be greater than zero.", "radialBandWidth")
     Dim sortItems As Array = GetSortItems(featurePtop).ToArray
-    ' The center is converted into the feature plane's local coordinates before the spiral is
-    ' computed.
-    Dim centerX As Double = PlaneUtilities.LocalX(centerPoint, featurePtop.Plane)
-    Dim centerY As Double = PlaneUtilities.LocalY(centerPoint, featurePtop.Plane)
+    ' The center uses the same coordinates as the sort items: global X and Y when the feature
+    ' plane is parallel to the global axes, and the plane's local coordinates otherwise.
+    Dim isGlobal As Boolean = PlaneUtilities.IsParallelToXYZ(featurePtop.Plane)
+    Dim centerX As Double = If(isGlobal, centerPoint.X, PlaneUtilities.LocalX(centerPoint, featurePtop.Plane))
+    Dim centerY As Double = If(isGlobal, centerPoint.Y, PlaneUtilities.LocalY(centerPoint, featurePtop.Plane))
     ' Only the clockwise constant passes True. Every other direction value sorts
     ' counterclockwise.
     SortUtility.Spiral(sortItems, centerX, centerY, radialBandWidth, startAngle, direction = EspritConstants.espClockDirection.espClockwise)
@@ -299,6 +300,12 @@ Public Class SortUtilities
   Optional ByVal startAngle As Double = 0, Optional ByVal direction As EspritConstants.espClockDirection = EspritConstants.espClockDirection.espClockwise, _
   Optional ByVal insertionIndex As Integer? = Nothing)
     If operations.Any Then
+      ' A plane parallel to the global axes sorts on global X and Y, so the local center is then
+      ' expressed in global X and Y too.
+      If PlaneUtilities.IsParallelToXYZ(plane) Then
+        SortSpiral(operations, plane.X + (localCenterX * plane.Ux) + (localCenterY * plane.Vx), plane.Y + (localCenterX * plane.Uy) + (localCenterY * plane.Vy), radialBandWidth, startAngle, direction, insertionIndex)
+        Return
+      End If
       Dim sortItems As Array = If(PlaneUtilities.IsParallelToXYZ(plane), _
                                   GetSortItems(operations).ToArray, GetSortItems(operations, plane).ToArray)
       SortUtility.Spiral(sortItems, localCenterX, localCenterY, radialBandWidth, startAngle, direction = EspritConstants.espClockDirection.espClockwise)
