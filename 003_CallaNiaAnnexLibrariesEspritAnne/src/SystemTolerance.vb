@@ -357,13 +357,13 @@ Public Class SystemUnitUtilities
     ''' <summary>
     ''' Case insensative RegEx to locate INCH names in file names.
     ''' </summary>
-    Private Shared ReadOnly InchRegex As New System.Text.RegularExpressions.Regex("([^A-Z])inch",
+    Private Shared ReadOnly InchRegex As New System.Text.RegularExpressions.Regex("(^|[^A-Z])inch",
                                                                                   System.Text.RegularExpressions.RegexOptions.IgnoreCase)
 
     ''' <summary>
     ''' Case insensative RegEx to locate METRIC names in file names.
     ''' </summary>
-    Private Shared ReadOnly MetricRegex As New System.Text.RegularExpressions.Regex("([^A-Z])metric",
+    Private Shared ReadOnly MetricRegex As New System.Text.RegularExpressions.Regex("(^|[^A-Z])metric",
                                                                                     System.Text.RegularExpressions.RegexOptions.IgnoreCase)
 
 #End Region 'Constants
@@ -378,9 +378,10 @@ Public Class SystemUnitUtilities
     ''' <returns>Returns True if the text reflects the INCH system unit name.</returns>
     Public Shared Function ContainsInch(ByVal text As String) As Boolean
 
-        ' The pattern needs one non-letter before "inch", and IgnoreCase applies to that class as
-        ' well. So "part_inch" and "part inch" match, while "pinch" and "inch" at the very start
-        ' of the text do not. Letters after the word are not checked, so "inches" also matches.
+        ' The pattern needs one non-letter or the start of the text before "inch", and IgnoreCase
+        ' applies to that class as well. So "part_inch", "part inch" and "inch" at the very start
+        ' of the text match, while "pinch" does not. Letters after the word are not checked, so
+        ' "inches" also matches.
         Return InchRegex.Match(text).Success
 
     End Function
