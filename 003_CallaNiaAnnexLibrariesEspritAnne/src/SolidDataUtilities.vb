@@ -597,15 +597,15 @@ Public Class WindowUtilitiesActive
     ''' Retrieves the specified window.
     ''' </summary>
     ''' <param name="caption">A string containing the window caption.</param>
-    ''' <param name="returnWindow">The return window object, set to the last window searched if not found.</param>
+    ''' <param name="returnWindow">The return window object, set to Nothing if not found.</param>
     ''' <returns>True if found, or false if not found.</returns>
     Public Shared Function TryGetWindow(caption As String, ByRef returnWindow As Esprit.Window) As Boolean
-        ' The ByRef parameter is the loop variable, so when no caption matches it holds the
-        ' last window enumerated; with no windows it keeps the caller's value.
+        ' The ByRef parameter is the loop variable, so it is cleared when no caption matches.
         For Each returnWindow In DocumentManagerBase.ActiveDocument.Windows
             ' The = comparison is case-sensitive under the default Option Compare Binary.
             If returnWindow.Caption = caption Then Return True
         Next
+        returnWindow = Nothing
         Return False
     End Function
     ''' <summary>

@@ -2326,13 +2326,22 @@ Public Class TechPageUtilities
 
         'Expects 16x16 default
 
-        Dim picture As IPictureDisp = ToIPictureDisp(Drawing.Icon.FromHandle(bitmap.GetHicon()))
+        Dim hIcon As IntPtr = bitmap.GetHicon()
+        Try
+            Dim picture As IPictureDisp = ToIPictureDisp(Drawing.Icon.FromHandle(hIcon))
 
-        ' The size is fixed at 16 here regardless of the bitmap's real dimensions. Use the
-        ' overload that takes a size for larger images.
-        EspritManager.TechnologyUtility.RegisterIcon(technologyType, technologySubType, 16, picture)
+            ' The size is fixed at 16 here regardless of the bitmap's real dimensions. Use the
+            ' overload that takes a size for larger images.
+            EspritManager.TechnologyUtility.RegisterIcon(technologyType, technologySubType, 16, picture)
+        Finally
+            DestroyIcon(hIcon)
+        End Try
 
     End Sub
+
+    <DllImport("user32.dll")>
+    Private Shared Function DestroyIcon(hIcon As IntPtr) As Boolean
+    End Function
 
     ''' <summary>
     ''' Load technology icon to that visible to ESPRIT.
@@ -2362,10 +2371,15 @@ Public Class TechPageUtilities
 
         ' GetHicon builds a Windows icon handle from the bitmap and Icon.FromHandle wraps it, so
         ' the picture is passed on as an icon, not a raw bitmap.
-        Dim picture As IPictureDisp = ToIPictureDisp(Drawing.Icon.FromHandle(bitmap.GetHicon()))
+        Dim hIcon As IntPtr = bitmap.GetHicon()
+        Try
+            Dim picture As IPictureDisp = ToIPictureDisp(Drawing.Icon.FromHandle(hIcon))
 
-        ' The size is passed through unchecked; the summary lists the values usually expected.
-        EspritManager.TechnologyUtility.RegisterIcon(technologyType, technologySubType, size, picture)
+            ' The size is passed through unchecked; the summary lists the values usually expected.
+            EspritManager.TechnologyUtility.RegisterIcon(technologyType, technologySubType, size, picture)
+        Finally
+            DestroyIcon(hIcon)
+        End Try
 
     End Sub
 
@@ -2530,6 +2544,8 @@ Public Class TechPageUtilities
 
         ' Falling out of the loop returns the Boolean default, False.
         returnGuiItem = Nothing
+        returnSubGroup = Nothing
+        returnGroup = Nothing
     End Function
 
     ''' <summary>
@@ -2680,6 +2696,8 @@ Public Class TechPageUtilities
                 End If
             Next
         End With
+        ' When nothing is found, the output is Nothing and the Boolean result falls back to False.
+        returnGuiItem = Nothing
     End Function
 
     ''' <summary>
@@ -2716,6 +2734,8 @@ Public Class TechPageUtilities
                 ' This guards the case where the lookup returns Nothing instead of throwing.
                 If group IsNot Nothing Then
                     .Remove(group)
+                Else
+                    Return False
                 End If
             End With
 
