@@ -165,18 +165,22 @@ Public Class TechnologyConversionUtilities
 
     Dim name As String = parameter.Name
     Dim angleIndex As Integer = name.IndexOf("angle", StringComparison.OrdinalIgnoreCase)
-    Select Case angleIndex
-      ' A match this early cannot be the tail of "rectangle", which needs 4 characters before
-      ' "angle".
-      Case 0 To 3
-        ' e.g. "angle", "100_angle", etc.
-        Return True
-      Case Is >= 4
-        ' e.g. "rectangle" contains "angle", but we don't want to treat it as an angle.
-        Return (name.IndexOf("rectangle", StringComparison.OrdinalIgnoreCase) <> angleIndex - 4)
-      Case Else
-        Return False
-    End Select
+    Do While angleIndex >= 0
+      Select Case angleIndex
+        ' A match this early cannot be the tail of "rectangle", which needs 4 characters before
+        ' "angle".
+        Case 0 To 3
+          ' e.g. "angle", "100_angle", etc.
+          Return True
+        Case Is >= 4
+          ' e.g. "rectangle" contains "angle", but we don't want to treat it as an angle.
+          If name.IndexOf("rectangle", angleIndex - 4, StringComparison.OrdinalIgnoreCase) <> angleIndex - 4 Then Return True
+        Case Else
+          Return False
+      End Select
+      angleIndex = name.IndexOf("angle", angleIndex + 1, StringComparison.OrdinalIgnoreCase)
+    Loop
+    Return False
 
   End Function
 
