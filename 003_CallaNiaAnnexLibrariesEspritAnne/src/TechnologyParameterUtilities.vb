@@ -489,14 +489,14 @@ Public Class TechnologyParameterUtilities
 	End Function
 
 	''' <summary>
-	''' Both the CL-code check and the lookup must succeed. An exception from the lookup is reported
-	''' as False with returnParameter Nothing.
+	''' Both the CL-code check and the lookup must succeed. An exception from either (a name that is
+	''' no CL code fails the check) is reported as False with returnParameter Nothing.
 	''' </summary>
 	Public Shared Function ParameterExists(technology As ITechnology, parameterName As String,
 										   Optional ByRef returnParameter As Parameter = Nothing) As Boolean
 		returnParameter = Nothing
-		If Not technology.HasClCode(parameterName) Then Return False
 		Try
+			If Not technology.HasClCode(parameterName) Then Return False
 			returnParameter = technology.Item(parameterName)
 		Catch ex As Exception
 			Return False
