@@ -263,8 +263,9 @@ Public Class TechnologyTypeUtilities
     Public Shared Function Is5x(ByVal technologyType As espTechnologyType) As Boolean
         ' All helpers below classify by the enum member name from ToString. A value with no
         ' declared name turns into digits and matches no prefix. This check matches
-        ' "espTechMill5x" anywhere in the name, not only at the start.
-        Return technologyType.ToString().IndexOf("espTechMill5x", System.StringComparison.OrdinalIgnoreCase) >= 0
+        ' "espTechMill5x" or "espTechLatheMill5x" anywhere in the name, not only at the start.
+        Return technologyType.ToString().IndexOf("espTechMill5x", System.StringComparison.OrdinalIgnoreCase) >= 0 OrElse
+            IsLathe5x(technologyType)
     End Function
 
     Public Shared Function IsLathe5x(ByVal technologyType As espTechnologyType) As Boolean
