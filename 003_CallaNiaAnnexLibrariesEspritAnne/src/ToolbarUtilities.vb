@@ -257,12 +257,13 @@ Public Class ToolbarUtilities
     Public Shared Sub RemoveToolbarSeparatorsOnEnd(ByVal toolbar As Esprit.ToolBar)
         With toolbar
             ' Count is tested first so Item is never called on an empty toolbar. Trimming
-            ' stops at the last non-separator.
+            ' stops at the last non-separator, or at a separator that cannot be removed.
             While .Count > 0 AndAlso .Item(.Count).Type = EspritConstants.espToolBarControl.espToolBarControlSeparator
                 Try
                     .Remove(.Count)
                 Catch ex As Exception
                     My.Application.Log.WriteException(ex, TraceEventType.Error, String.Format("Toolbars({0}).Remove({1})", toolbar.Name, .Count))
+                    Exit While
                 End Try
             End While
         End With
