@@ -183,6 +183,7 @@ Public Class VbeUtilities
 
     Public Shared Function TryCopyReference(reference As Reference, destination As VBProject,
                                             Optional ByRef returnReference As Reference = Nothing) As Boolean
+        returnReference = Nothing
         With reference
             ' The reference is re-added by Guid and version, not by path. Failures are swallowed
             ' and give False.
