@@ -22,6 +22,10 @@ Public Class VersionInfoDialog
     ''' </summary>
     Private ReadOnly helpManager As HelpManager
     ''' <summary>
+    ''' Releases an icon handle created by GetHicon.
+    ''' </summary>
+    Private Declare Function DestroyIcon Lib "user32" (hIcon As IntPtr) As Boolean
+    ''' <summary>
     ''' The text for this dialog's help string resource.
     ''' </summary>
     Public Shared ReadOnly Property HelpString As String
@@ -120,7 +124,11 @@ Public Class VersionInfoDialog
         Me.AutoSize = False
         btnCheckForUpdates.Text = My.Resources.VersionInformationCheckForUpdates
         grpEspritVersion.Text = My.Resources.VersionInformationESPRITVersion
-        Me.Icon = Drawing.Icon.FromHandle(My.Resources.VersionInformation16.GetHicon())
+        Dim hIcon As IntPtr = My.Resources.VersionInformation16.GetHicon()
+        Using tempIcon As Drawing.Icon = Drawing.Icon.FromHandle(hIcon)
+            Me.Icon = DirectCast(tempIcon.Clone(), Drawing.Icon)
+        End Using
+        DestroyIcon(hIcon)
         Me.KeyPreview = True
         Me.Text = My.Resources.VersionInformationToolTip
     End Sub
