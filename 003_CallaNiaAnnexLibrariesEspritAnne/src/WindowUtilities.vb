@@ -172,7 +172,10 @@ Private Const tempViewPlaneName As String = "TemporaryViewPlane"
    Private Shared Sub SetViewToActivePlane(ByVal window As Esprit.IWindow,
                                            ByVal Optional fitWindow As Boolean = True)
       ' Re-activating the current active plane is how the top view is applied here.
+      Dim originalWindow = window.Document.Windows.ActiveWindow
+      window.Document.Windows.ActiveWindow = window
       window.Document.ActivePlane.Activate()
+      window.Document.Windows.ActiveWindow = originalWindow
       If fitWindow Then
          window.Fit()
       End If
@@ -254,8 +257,8 @@ Private Const tempViewPlaneName As String = "TemporaryViewPlane"
    End Sub
 
     ''' <summary>
-    ''' The ByRef argument is the loop variable, so on a False result it holds the last window
-    ''' enumerated, not Nothing. Rely only on the return value.
+    ''' The ByRef argument is the loop variable, so it is cleared on a False result; it then
+    ''' holds Nothing, not the last window enumerated.
     ''' </summary>
     Public Shared Function TryGetWindow(ByVal caption As String,
                                         ByRef returnWindow As Esprit.Window) As Boolean
@@ -264,6 +267,7 @@ Private Const tempViewPlaneName As String = "TemporaryViewPlane"
                 Return True
             End If
         Next
+        returnWindow = Nothing
         Return False
     End Function
 
