@@ -36,11 +36,13 @@ Public NotInheritable Class WorkCoordinateEqualityComparer
     End Function
 
     ''' <summary>
-    ''' The hash comes from Key, not from the compared fields, so in hashed collections only
-    ''' coordinates with the same Key can match. CInt requires Key to be numeric.
+    ''' The hash comes only from the fields compared exactly (numbers and rotate type), so
+    ''' coordinates that compare equal always share a hash.
     ''' </summary>
     Public Overrides Function GetHashCode(ByVal workCoordinate As Esprit.IWorkCoordinate) As Integer
-        Return CInt(workCoordinate.Key)
+        Return workCoordinate.NumberStandard.GetHashCode() Xor
+               workCoordinate.NumberAdditional.GetHashCode() Xor
+               workCoordinate.RotateType.GetHashCode()
     End Function
 End Class
 
@@ -82,8 +84,9 @@ Public NotInheritable Class WorkCoordinateOrientationDataEqualityComparer
     End Function
 
     Public Overrides Function GetHashCode(ByVal workCoordinate As Esprit.IWorkCoordinate) As Integer
-        ' Same Key-based hash as the full comparer, with the same numeric requirement.
-        Return CInt(workCoordinate.Key)
+        ' Every compared field is matched within tolerance or structurally, so no field can
+        ' be hashed consistently; a constant hash keeps equal items together.
+        Return 0
     End Function
 End Class
 
