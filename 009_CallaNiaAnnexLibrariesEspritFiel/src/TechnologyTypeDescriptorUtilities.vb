@@ -67,7 +67,7 @@ Public Class TechnologyTypeDescriptorUtilities
                     .Add(New TechnologyTypeDescriptor(espTechnologyType.espTechCustomCycleST, MenuCategory.CommonMachiningSolidTurn, "Custom Cycle (SolidTurn)", True))
                     .Add(New TechnologyTypeDescriptor(espTechnologyType.espSTCommonMachiningTech, MenuCategory.CommonMachiningSolidTurn, "Insert Technology (SolidMillTurn Drill Cycles)"))
                     .Add(New TechnologyTypeDescriptor(espTechnologyType.espSTTechnologyToInsert, MenuCategory.CommonMachiningSolidTurn, "Insert Technology (SolidMillTurn)"))
-                    .Add(New TechnologyTypeDescriptor(espTechnologyType.espSTIndexableCounterBoring, MenuCategory.CommonMachiningSolidMill, "Insert Technology (SolidTurn)"))
+                    .Add(New TechnologyTypeDescriptor(espTechnologyType.espSTIndexableCounterBoring, MenuCategory.CommonMachiningSolidTurn, "Insert Technology (SolidTurn)"))
                     .Add(New TechnologyTypeDescriptor(espTechnologyType.espSTParkCycle, MenuCategory.CommonMachiningSolidTurn, "Park Cycle (SolidTurn)"))
                     ' Milling tools run from here through UnderCut Mill. Together with the
                     ' turning inserts below, they are the only entries AllTools returns and
