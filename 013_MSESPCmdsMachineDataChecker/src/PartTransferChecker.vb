@@ -35,9 +35,9 @@ Public Class PartTransferChecker
             End Try
 
             Dim ParentFolderPath As String = Path.GetDirectoryName(_TargetPath)
-            ' This is a case-sensitive substring test against the whole parent directory path. The
-            ' name passes if it appears anywhere in that path, not only in the last folder.
-            If ParentFolderPath.Contains(Template.MachineType) Then
+            ' This is a case-sensitive equality test against the name of the last folder in the
+            ' parent directory path.
+            If String.Equals(Path.GetFileName(ParentFolderPath), Template.MachineType) Then
                 _LogManager.Add(_PackageName, _FolderName, _TargetName, "Check machine type name in template.", MS.ESP.Cmds.MachineDataChecker.LogRecord.MessageTypes.Information, "Machine type name is same as parent folder.", DateAndTime.Now)
             Else
                 _LogManager.Add(_PackageName, _FolderName, _TargetName, "Check machine type name in template.", MS.ESP.Cmds.MachineDataChecker.LogRecord.MessageTypes.Warning, "Machine type name should be same as parent folder.", DateAndTime.Now)
