@@ -9,6 +9,8 @@ Imports System.IO
 Public Class TemplateChecker
     Inherits IChecker
 
+    Private _TemplateOpened As Boolean = False
+
 #Region " Constructor "
 
     Public Sub New(ByRef Application As Esprit.Application, ByRef LogManager As LogManager, ByVal TargetPath As String, Optional ByVal CheckType As CheckTypes = CheckTypes.Unknown, Optional ByVal PackageName As String = "")
@@ -23,12 +25,15 @@ Public Class TemplateChecker
 
     ''' <summary>
     ''' _OpenFile must come before the checks that read _Application.Document or Configuration. If
-    ''' opening fails, those checks read whatever document was open before. _CheckColors and
-    ''' _CheckKBMSettings have no handler, so an exception there skips the rest and leaves DoCheck.
+    ''' opening fails, those checks are skipped. _CheckColors has no handler, so an exception there
+    ''' skips the rest and leaves DoCheck.
     ''' </summary>
     Public Overrides Sub DoCheck()
         _CheckFileNameFormat()
         _OpenFile()
+        If _TemplateOpened = False Then
+            Exit Sub
+        End If
         _CheckUnit()
         _CheckMachineSetup()
         _CheckColors()
@@ -55,8 +60,10 @@ Public Class TemplateChecker
             End If
             _Application.Configuration.ShowTemplateDialog = False
             _Application.Open(_TargetPath)
+            _TemplateOpened = True
             _LogManager.Add(_PackageName, _FolderName, _TargetName, "Check reading template.", MS.ESP.Cmds.MachineDataChecker.LogRecord.MessageTypes.Information, "Template is readable.", DateAndTime.Now)
         Catch ex As Exception
+            _TemplateOpened = False
             _LogManager.Add(_PackageName, _FolderName, _TargetName, "Check reading template.", MS.ESP.Cmds.MachineDataChecker.LogRecord.MessageTypes.Warning, "Failed to read the template.", DateAndTime.Now)
         End Try
     End Sub
@@ -126,13 +133,13 @@ Public Class TemplateChecker
     Private Sub _CheckKBMSettings()
         Dim Properties As EspritProperties.CustomProperties = _Application.Document.CustomProperties
 
-        ' The property is read outside the Try. A missing property therefore leaves DoCheck
-        ' instead of being logged.
-        Dim PartName As String = Properties("KBM_PartName").Value
+        ' The property is read inside the Try. A missing property is therefore logged as a
+        ' failed check.
         ' Rules are tested in order, and only the first failing rule's message is logged.
         ' Machining types other than Milling and TurnMill have no type rule. A TurnMill part must
         ' contain "MillTurn", not "TurnMill".
         Try
+            Dim PartName As String = Properties("KBM_PartName").Value
             If PartName.Contains("ZaldaNo") = False Then
                 Throw New Exception("KBM_PartName is not correct.")
             End If
@@ -153,10 +160,10 @@ Public Class TemplateChecker
             _LogManager.Add(_PackageName, _FolderName, _TargetName, "Check KBM_PartName.", MS.ESP.Cmds.MachineDataChecker.LogRecord.MessageTypes.Caution, ex.Message, DateAndTime.Now)
         End Try
 
-        ' This is read outside the Try, like KBM_PartName. The KBM_PartName result has already
+        ' This is read inside the Try, like KBM_PartName. The KBM_PartName result has already
         ' been logged before this read.
-        Dim StandardName As String = Properties("KBM_StandardName").Value
         Try
+            Dim StandardName As String = Properties("KBM_StandardName").Value
             If StandardName.Contains("ZaldaNo") = False Then
                 Throw New Exception("KBM_StandardName is not correct.")
             End If

@@ -46,7 +46,7 @@ Public Class TemplatesFolderChecker
                 ' files are ignored and subfolders are not searched.
                 If (String.Compare(File.Extension, ".est", True) = 0) Then
                     Dim Checker As New TemplateChecker(_Application, _LogManager, File.FullName, _CheckType, _PackageName)
-                    ' TemplateChecker.DoCheck can throw from its colour or KBM checks. Such an
+                    ' TemplateChecker.DoCheck can throw from its colour checks. Such an
                     ' exception ends the loop, so the remaining templates and the count check are
                     ' skipped.
                     Checker.DoCheck()
