@@ -72,11 +72,11 @@ Public Class TechnologyFolderChecker
                 End If
             Next
 
-            ' A count of 2 or more is fine. A count of 1 falls into the odd-count branch, and only
-            ' a count of 0 reaches the "less than two" branch.
-            If FileNameList.Count > 1 Then
+            ' An even count of 2 or more is fine. An odd count above 1 falls into the odd-count
+            ' branch, and a count of 0 or 1 reaches the "less than two" branch.
+            If FileNameList.Count > 1 AndAlso FileNameList.Count Mod 2 = 0 Then
                 _LogManager.Add(_PackageName, _FolderName, "", "Check number of machine setups.", MS.ESP.Cmds.MachineDataChecker.LogRecord.MessageTypes.Information, "Number of machine setups is two or more.", DateAndTime.Now)
-            ElseIf FileNameList.Count Mod 2 > 0 Then
+            ElseIf FileNameList.Count > 1 Then
                 _LogManager.Add(_PackageName, _FolderName, "", "Check number of machine setups.", MS.ESP.Cmds.MachineDataChecker.LogRecord.MessageTypes.Warning, "Number of Machine Setup is not even.", DateAndTime.Now)
             Else
                 _LogManager.Add(_PackageName, _FolderName, "", "Check number of machine setups.", MS.ESP.Cmds.MachineDataChecker.LogRecord.MessageTypes.Warning, "Number of machine setups is less than two.", DateAndTime.Now)

@@ -54,11 +54,11 @@ Public Class TemplatesFolderChecker
                 End If
             Next
 
-            ' A count of 2 or more is fine. A count of 1 falls into the odd-count branch, and only
-            ' a count of 0 reaches the "less than two" branch.
-            If NumOfTempaltes > 1 Then
+            ' An even count of 2 or more is fine. An odd count above 1 falls into the odd-count
+            ' branch, and a count of 0 or 1 reaches the "less than two" branch.
+            If NumOfTempaltes > 1 AndAlso NumOfTempaltes Mod 2 = 0 Then
                 _LogManager.Add(_PackageName, _FolderName, "", "Check number of templates.", MS.ESP.Cmds.MachineDataChecker.LogRecord.MessageTypes.Information, "Number of templates is two or more.", DateAndTime.Now)
-            ElseIf NumOfTempaltes Mod 2 > 0 Then
+            ElseIf NumOfTempaltes > 1 Then
                 _LogManager.Add(_PackageName, _FolderName, "", "Check number of templates.", MS.ESP.Cmds.MachineDataChecker.LogRecord.MessageTypes.Warning, "Number of templates is not even.", DateAndTime.Now)
             Else
                 _LogManager.Add(_PackageName, _FolderName, "", "Check number of templates.", MS.ESP.Cmds.MachineDataChecker.LogRecord.MessageTypes.Warning, "Number of templates is less than two.", DateAndTime.Now)
