@@ -84,6 +84,7 @@ Public Class Command : Inherits ICommand
 
             PTop = CType(_Document, ESPRIT.IDualDocument).GetAnyElement(My.Resources.Resources.TXT_HOLESPLIT_PTOPSELECTION, EspritConstants.espGraphicObjectType.espPtopObject)
             If PTop.TypeName = "Unknown" Then
+                PTop = Nothing
                 Throw New Exception
             End If
         Catch ex As Exception
