@@ -158,7 +158,7 @@ Public Class OnTurretSteadyRest
             End If
 
         Catch ex As Exception
-
+            Throw ex
         End Try
     End Sub
     ''' <summary>
