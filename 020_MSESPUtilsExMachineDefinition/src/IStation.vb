@@ -387,9 +387,9 @@ Public MustInherit Class IStation
                 XMLReadUtilities.GetInnerText(Document, "/TurretToolHolder/Position/X", .X, True)
                 XMLReadUtilities.GetInnerText(Document, "/TurretToolHolder/Position/Y", .Y, True)
                 XMLReadUtilities.GetInnerText(Document, "/TurretToolHolder/Position/Z", .Z, True)
-                ' This uses the head's ESPRITOrientation axes, while _ReadParameters and
-                ' _WriteParameters use the ToolPositionOrientation axes.
-                _Position = _TransformESPRITWorldCoordToHeadESPRITCoord(HeadModelPositionFromXML)
+                ' This uses the ToolPositionOrientation axes, the same ones that
+                ' _ReadParameters and _WriteParameters use.
+                _Position = _TransformESPRITWorldCoordToToolPositionCoord(HeadModelPositionFromXML)
             End With
 
             'Read tool attach position of "Main".
