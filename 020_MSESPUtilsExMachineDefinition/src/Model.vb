@@ -311,9 +311,9 @@ Public Class IModel
 				Exit Try
 			End If
 			ExplorerUtilities.FolderEx.Create(FolderPath)
-			' No overwrite is requested, so the copy throws if a file of that name already
-			' exists in FolderPath, e.g. when the same model is written twice to one folder.
-			IO.File.Copy(_FilePath, IO.Path.Combine(FolderPath, IO.Path.GetFileName(_FilePath)))
+			' Overwrite is requested, so writing the same model twice to one folder replaces
+			' the earlier copy of that file.
+			IO.File.Copy(_FilePath, IO.Path.Combine(FolderPath, IO.Path.GetFileName(_FilePath)), True)
 		Catch ex As Exception
 			Throw ex
 		End Try
