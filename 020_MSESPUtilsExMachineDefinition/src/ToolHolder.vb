@@ -43,6 +43,9 @@ Public Class ToolHolder
 		Try
 			_Type = Types.ToolHolder
 			_Model = IModel.Create(FilePath)
+			If _Model Is Nothing Then
+				Throw New Exception(MS.VB.Utils.CommonResources.Messages.TXT_COMMON_FAILEDTOREADMODEL)
+			End If
 			_Model.Color = Drawing.Color.Blue
 			_Name = _Model.Name
 		Catch ex As Exception
