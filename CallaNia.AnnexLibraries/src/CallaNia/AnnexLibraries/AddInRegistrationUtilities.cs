@@ -42,7 +42,6 @@ namespace CallaNia.AnnexLibraries
 			catch (Exception ex)
 			{
 				ProjectData.SetProjectError(ex);
-				Exception ex2 = ex;
 				ProjectData.ClearProjectError();
 			}
 		}
@@ -53,22 +52,21 @@ namespace CallaNia.AnnexLibraries
 		/// </summary>
 		private static int GetLoadBehaviorValue(string subKeyName)
 		{
-			int integer;
+			int loadBehavior;
 			try
 			{
 				using (RegistryKey registryKey = Registry.LocalMachine.OpenSubKey(subKeyName))
 				{
-					integer = Conversions.ToInteger(registryKey.GetValue(LoadBehaviorValueName));
+					loadBehavior = Conversions.ToInteger(registryKey.GetValue(LoadBehaviorValueName));
 				}
 			}
 			catch (Exception ex)
 			{
 				ProjectData.SetProjectError(ex);
-				Exception ex2 = ex;
-				integer = 0;
+				loadBehavior = 0;
 				ProjectData.ClearProjectError();
 			}
-			return integer;
+			return loadBehavior;
 		}
 
 		/// <summary>
@@ -85,7 +83,6 @@ namespace CallaNia.AnnexLibraries
 			catch (Exception ex)
 			{
 				ProjectData.SetProjectError(ex);
-				Exception ex2 = ex;
 				ProjectData.ClearProjectError();
 			}
 			return returnKey != null;
@@ -100,13 +97,12 @@ namespace CallaNia.AnnexLibraries
 			{
 				using (RegistryKey registryKey = Registry.LocalMachine.OpenSubKey(subKeyName, true))
 				{
-					registryKey.SetValue("LoadBehavior", (loadOnStartup ? 1 : 0));
+					registryKey.SetValue(LoadBehaviorValueName, (loadOnStartup ? 1 : 0));
 				}
 			}
 			catch (Exception ex)
 			{
 				ProjectData.SetProjectError(ex);
-				Exception ex2 = ex;
 				ProjectData.ClearProjectError();
 			}
 		}
@@ -136,11 +132,11 @@ namespace CallaNia.AnnexLibraries
 			{
 				using (registryKey)
 				{
-					foreach (string a in registryKey.GetSubKeyNames())
+					foreach (string subKeyName in registryKey.GetSubKeyNames())
 					{
 						// Matching ignores case, so "MyAddIn.Connect" matches a subkey
 						// "myaddin.connect".
-						if (string.Equals(addInName, a, StringComparison.OrdinalIgnoreCase))
+						if (string.Equals(addInName, subKeyName, StringComparison.OrdinalIgnoreCase))
 						{
 							result = true;
 							return result;
@@ -165,9 +161,9 @@ namespace CallaNia.AnnexLibraries
 			{
 				using (registryKey)
 				{
-					foreach (string a in registryKey.GetSubKeyNames())
+					foreach (string subKeyName in registryKey.GetSubKeyNames())
 					{
-						if (string.Equals(addInName, a, StringComparison.OrdinalIgnoreCase))
+						if (string.Equals(addInName, subKeyName, StringComparison.OrdinalIgnoreCase))
 						{
 							result = true;
 							return result;
@@ -187,9 +183,9 @@ namespace CallaNia.AnnexLibraries
 			{
 				using (registryKey)
 				{
-					foreach (string a in registryKey.GetSubKeyNames())
+					foreach (string subKeyName in registryKey.GetSubKeyNames())
 					{
-						if (string.Equals(addInName, a, StringComparison.OrdinalIgnoreCase))
+						if (string.Equals(addInName, subKeyName, StringComparison.OrdinalIgnoreCase))
 						{
 							result = true;
 							return result;
@@ -209,18 +205,18 @@ namespace CallaNia.AnnexLibraries
 		public static int GetEspritAddInLoadBehavior(string addInName)
 		{
 			int loadBehaviorValue = 0;
-			bool flag = false;
+			bool registeredAsExtension = false;
 			// If the name is under both keys, this getter deletes the Extensions entry as a side
 			// effect, so reading the value can change the registry.
-			if (EspritAddInIsRegistered(addInName, ref flag))
+			if (EspritAddInIsRegistered(addInName, ref registeredAsExtension))
 			{
-				if (flag)
+				if (registeredAsExtension)
 				{
 					UnregisterEspritExtension(addInName);
 				}
 				loadBehaviorValue = GetLoadBehaviorValue(EspritAddInsKeyName + addInName);
 			}
-			else if (flag)
+			else if (registeredAsExtension)
 			{
 				loadBehaviorValue = GetLoadBehaviorValue(EspritExtensionsKeyName + addInName);
 			}
@@ -256,16 +252,15 @@ namespace CallaNia.AnnexLibraries
 				Type[] exportedTypes = assembly.GetExportedTypes();
 				string typeName = string.Empty;
 				string name = assembly.GetName().Name;
-				string value = ((GuidAttribute)attributes[typeof(GuidAttribute)]).Value;
-				string value2 = ((ProgIdAttribute)attributes[typeof(ProgIdAttribute)]).Value;
+				string guid = ((GuidAttribute)attributes[typeof(GuidAttribute)]).Value;
+				string progId = ((ProgIdAttribute)attributes[typeof(ProgIdAttribute)]).Value;
 				attributes = null;
-				Type[] array = exportedTypes;
-				for (int i = 0; i < array.Length; i++)
+				for (int i = 0; i < exportedTypes.Length; i++)
 				{
-					Type type = array[i];
+					Type type = exportedTypes[i];
 					// Guid.ToString gives the lowercase hyphenated form, so the comparison ignores
 					// case to match the attribute text.
-					if (string.Equals(value, type.GUID.ToString(), StringComparison.OrdinalIgnoreCase))
+					if (string.Equals(guid, type.GUID.ToString(), StringComparison.OrdinalIgnoreCase))
 					{
 						typeName = type.Name;
 						break;
@@ -274,7 +269,7 @@ namespace CallaNia.AnnexLibraries
 				// With no GUID match, typeName stays empty, giving "AssemblyName." and then the
 				// exception below.
 				result = name + "." + typeName;
-				if (!string.Equals(result, value2, StringComparison.OrdinalIgnoreCase))
+				if (!string.Equals(result, progId, StringComparison.OrdinalIgnoreCase))
 				{
 					throw new ArgumentException("Cannot find an ExportedType with GUID matching that of the given Class Type.", "fromClassType");
 				}
@@ -282,7 +277,6 @@ namespace CallaNia.AnnexLibraries
 			catch (Exception ex)
 			{
 				ProjectData.SetProjectError(ex);
-				Exception ex2 = ex;
 				throw;
 			}
 			return result;
@@ -294,18 +288,18 @@ namespace CallaNia.AnnexLibraries
 		/// <param name="addInName">The name of the AddIn as registered.</param>
 		public static void SetEspritAddInLoadOnStartup(string addInName, bool loadOnStartup = true)
 		{
-			bool flag = false;
+			bool registeredAsExtension = false;
 			// Same rules as the getter: a name under both keys loses its Extensions entry, and
 			// only an Extensions-only name is written there.
-			if (EspritAddInIsRegistered(addInName, ref flag))
+			if (EspritAddInIsRegistered(addInName, ref registeredAsExtension))
 			{
-				if (flag)
+				if (registeredAsExtension)
 				{
 					UnregisterEspritExtension(addInName);
 				}
 				SetLoadBehaviorValue(EspritAddInsKeyName + addInName, loadOnStartup);
 			}
-			else if (flag)
+			else if (registeredAsExtension)
 			{
 				SetLoadBehaviorValue(EspritExtensionsKeyName + addInName, loadOnStartup);
 			}
@@ -353,9 +347,9 @@ namespace CallaNia.AnnexLibraries
 						{
 							friendlyName = addInName;
 						}
-						registryKey.SetValue("FriendlyName", friendlyName);
-						registryKey.SetValue("Description", (description != null) ? description : string.Empty);
-						registryKey.SetValue("LoadBehavior", (loadBehavior > 0) ? 1 : 0);
+						registryKey.SetValue(FriendlyNameValueName, friendlyName);
+						registryKey.SetValue(DescriptionValueName, (description != null) ? description : string.Empty);
+						registryKey.SetValue(LoadBehaviorValueName, (loadBehavior > 0) ? 1 : 0);
 					}
 					// Success is confirmed by reading back, not by the writes alone.
 					result = EspritAddInIsRegistered(addInName);
@@ -363,7 +357,6 @@ namespace CallaNia.AnnexLibraries
 				catch (Exception ex)
 				{
 					ProjectData.SetProjectError(ex);
-					Exception ex2 = ex;
 					result = false;
 					ProjectData.ClearProjectError();
 				}
@@ -381,21 +374,20 @@ namespace CallaNia.AnnexLibraries
 					// Empty values are skipped, so values already on an existing key are kept.
 					if (!string.IsNullOrEmpty(description))
 					{
-						registryKey.SetValue("Description", description);
+						registryKey.SetValue(DescriptionValueName, description);
 					}
 					if (!string.IsNullOrEmpty(friendlyName))
 					{
-						registryKey.SetValue("FriendlyName", friendlyName);
+						registryKey.SetValue(FriendlyNameValueName, friendlyName);
 					}
-					registryKey.SetValue("LoadBehavior", 1);
-					registryKey.SetValue("SupportBuild", 2);
+					registryKey.SetValue(LoadBehaviorValueName, 1);
+					registryKey.SetValue(SupportBuildValueName, 2);
 				}
 				result = EspritExtensionIsRegistered(addInName);
 			}
 			catch (Exception ex)
 			{
 				ProjectData.SetProjectError(ex);
-				Exception ex2 = ex;
 				result = false;
 				ProjectData.ClearProjectError();
 			}

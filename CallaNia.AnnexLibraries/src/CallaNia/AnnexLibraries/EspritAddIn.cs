@@ -54,11 +54,11 @@ namespace CallaNia.AnnexLibraries
 		{
 			get
 			{
-				MySettings @default = MySettings.Default;
+				MySettings settings = MySettings.Default;
 				int? result;
-				if (IsValidEspritLangaugeValue(@default.PreviousLanguage))
+				if (IsValidEspritLangaugeValue(settings.PreviousLanguage))
 				{
-					result = @default.PreviousLanguage;
+					result = settings.PreviousLanguage;
 				}
 				else
 				{
@@ -72,9 +72,9 @@ namespace CallaNia.AnnexLibraries
 				{
 					if (IsValidEspritLangaugeValue((int)value))
 					{
-						MySettings @default = MySettings.Default;
-						@default.PreviousLanguage = (int)value;
-						@default.Save();
+						MySettings settings = MySettings.Default;
+						settings.PreviousLanguage = (int)value;
+						settings.Save();
 					}
 				}
 			}
@@ -160,16 +160,16 @@ namespace CallaNia.AnnexLibraries
 				Array values = Enum.GetValues(typeof(T));
 				
 				{
-					int integer = Conversions.ToInteger(values.GetValue(values.GetUpperBound(0)));
+					int lastValue = Conversions.ToInteger(values.GetValue(values.GetUpperBound(0)));
 					// When the last value is not negative, the first and last declared values are
 					// used as the minimum and maximum. Otherwise the values are scanned. Cast<int>
 					// needs an int-based enum.
-					if (integer >= 0)
+					if (lastValue >= 0)
 					{
 						result = new int[]
 						{
 							Conversions.ToInteger(values.GetValue(0)),
-							integer
+							lastValue
 						};
 					}
 					else
@@ -186,7 +186,6 @@ namespace CallaNia.AnnexLibraries
 			catch (ArgumentException ex)
 			{
 				ProjectData.SetProjectError(ex);
-				ArgumentException ex2 = ex;
 				throw;
 			}
 			return result;
@@ -199,8 +198,7 @@ namespace CallaNia.AnnexLibraries
 		protected static bool IsValidEspritLangaugeValue(int value)
 		{
 			bool result;
-			int num = value;
-			if (new int?(num).Value >= MinMaxEspritLanguageValues[0] && new int?(num).Value <= MinMaxEspritLanguageValues[1])
+			if (value >= MinMaxEspritLanguageValues[0] && value <= MinMaxEspritLanguageValues[1])
 			{
 				result = true;
 			}

@@ -85,19 +85,19 @@ namespace CallaNia.AnnexLibraries
 			// back to the main assembly rather than being loaded from these folders.
 			if (fullName.IndexOf(".resources", StringComparison.OrdinalIgnoreCase) < 0)
 			{
-				string[] array = fullName.Split(new char[] { ',' });
+				string[] nameParts = fullName.Split(comma);
 				System.Reflection.Assembly assembly = null;
 				// Only the simple name is used, so version, culture and key are ignored.
 				// "PostProcessorNet, Version=..." probes for "PostProcessorNet.dll".
-				string text = array[0];
-				string text2 = null;
-				if (TryResolveEspritReference(text, ref assembly, ref text2))
+				string assemblyName = nameParts[0];
+				string pathName = null;
+				if (TryResolveEspritReference(assemblyName, ref assembly, ref pathName))
 				{
 					return assembly;
 				}
-				text = array[0];
-				text2 = null;
-				if (TryResolveAnnexLibraryReference(text, ref assembly, ref text2))
+				assemblyName = nameParts[0];
+				pathName = null;
+				if (TryResolveAnnexLibraryReference(assemblyName, ref assembly, ref pathName))
 				{
 					return assembly;
 				}
@@ -110,13 +110,13 @@ namespace CallaNia.AnnexLibraries
 			string fullName = args.Name;
 			if (fullName.IndexOf(".resources", StringComparison.OrdinalIgnoreCase) < 0)
 			{
-				string[] array = fullName.Split(new char[] { ',' });
+				string[] nameParts = fullName.Split(comma);
 				System.Reflection.Assembly assembly = null;
-				string text = null;
-				if (TryResolveEspritReference(array[0], ref assembly, ref text) || TryResolveAnnexLibraryReference(array[0], ref assembly, ref text))
+				string pathName = null;
+				if (TryResolveEspritReference(nameParts[0], ref assembly, ref pathName) || TryResolveAnnexLibraryReference(nameParts[0], ref assembly, ref pathName))
 				{
 					applicationLog.WriteEntry("Resolved: " + fullName);
-					applicationLog.WriteEntry("With: " + text);
+					applicationLog.WriteEntry("With: " + pathName);
 					return assembly;
 				}
 				applicationLog.WriteEntry("Warning: Unable to Resolve: " + fullName, TraceEventType.Warning, 3);
@@ -181,7 +181,6 @@ namespace CallaNia.AnnexLibraries
 			catch (Exception ex)
 			{
 				ProjectData.SetProjectError(ex);
-				Exception ex2 = ex;
 				result = false;
 				ProjectData.ClearProjectError();
 			}
@@ -202,8 +201,8 @@ namespace CallaNia.AnnexLibraries
 		/// <returns>True = Assembly found and loaded. False = Assembly not found.</returns>
 		public static bool TryResolveReference(string assemblyFullName, string searchFolder, ref System.Reflection.Assembly returnAssembly, [Optional][DefaultParameterValue(null)] ref string returnPathName)
 		{
-			string[] array = assemblyFullName.Split(new char[] { ',' });
-			return TryGetAssemblyPath(array[0], searchFolder, ref returnPathName) && TryLoadFrom(returnPathName, ref returnAssembly);
+			string[] nameParts = assemblyFullName.Split(comma);
+			return TryGetAssemblyPath(nameParts[0], searchFolder, ref returnPathName) && TryLoadFrom(returnPathName, ref returnAssembly);
 		}
 
 		private static bool TryResolveReference(string basePath, ref System.Reflection.Assembly returnAssembly, [Optional][DefaultParameterValue(null)] ref string returnPathName)
