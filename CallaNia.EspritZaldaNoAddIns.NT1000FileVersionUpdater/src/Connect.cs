@@ -122,12 +122,12 @@ namespace CallaNia.EspritZaldaNoAddIns.NT1000FileVersionUpdater {
                 return Result;
             }
             set {
-                var argsettings = My.MySettingsProperty.Settings;
+                var settings = My.MySettingsProperty.Settings;
 
                 // Null is ignored, so a stored language is never cleared through this setter.
                 if (value.HasValue) {
-                    argsettings.PreviousLanguage = value.Value;
-                    argsettings.Save();
+                    settings.PreviousLanguage = value.Value;
+                    settings.Save();
                 }
             }
         }

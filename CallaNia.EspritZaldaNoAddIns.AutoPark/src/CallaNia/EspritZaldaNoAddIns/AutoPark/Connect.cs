@@ -120,12 +120,11 @@ namespace CallaNia.EspritZaldaNoAddIns.AutoPark {
 
             // A null value is ignored, so the saved language is never cleared.
             set {
-                var _My_MySettings = My.MySettingsProperty.Settings;
+                var settings = My.MySettingsProperty.Settings;
                 if (value != null) {
-                    _My_MySettings.PreviousLanguage = (int)value;
-                    _My_MySettings.Save();
+                    settings.PreviousLanguage = (int)value;
+                    settings.Save();
                 }
-                _My_MySettings = null;
             }
 
         }
