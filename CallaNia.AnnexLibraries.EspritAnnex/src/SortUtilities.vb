@@ -306,8 +306,7 @@ Public Class SortUtilities
         SortSpiral(operations, plane.X + (localCenterX * plane.Ux) + (localCenterY * plane.Vx), plane.Y + (localCenterX * plane.Uy) + (localCenterY * plane.Vy), radialBandWidth, startAngle, direction, insertionIndex)
         Return
       End If
-      Dim sortItems As Array = If(PlaneUtilities.IsParallelToXYZ(plane), _
-                                  GetSortItems(operations).ToArray, GetSortItems(operations, plane).ToArray)
+      Dim sortItems As Array = GetSortItems(operations, plane).ToArray
       SortUtility.Spiral(sortItems, localCenterX, localCenterY, radialBandWidth, startAngle, direction = EspritConstants.espClockDirection.espClockwise)
       ReorderOperations(sortItems.Cast(Of EspritSort.PointProfileSortItem), insertionIndex)
     End If
