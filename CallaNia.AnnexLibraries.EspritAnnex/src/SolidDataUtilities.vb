@@ -393,8 +393,7 @@ Public Class SolidUtilitiesActive
     ''' <returns>A string containing the solid key.</returns>
     Public Shared Function GetSolidKey(solidBody As EspritSolids.ISolidBody) As String
         ' Like the ISolidEntity overload, a missing solid gives an empty string.
-        Dim solid As Esprit.Solid = GetSolid(solidBody)
-        Return If(solid Is Nothing, String.Empty, solid.Key)
+        Return SolidUtilities.GetSolidKey(solidBody)
     End Function
     ''' <summary>
     ''' Retrieves the key for the corresponding solid body.
