@@ -549,8 +549,8 @@ Public Class OutputWindowUtilitiesActive
         With ApplicationManager.ActiveOutputWindow
             .FontFamily = newFontName
             ' CInt rounds to the nearest integer and sends halves to even, so 10.5 becomes 10 and
-            ' 11.5 becomes 12. The default of 0 is passed through unchanged.
-            .FontSize = CInt(newFontSize)
+            ' 11.5 becomes 12. An omitted size (0) leaves the window's size as it is.
+            If newFontSize <> 0 Then .FontSize = CInt(newFontSize)
             ' Italic and bold are set independently, and False resets each one to normal rather
             ' than leaving the window's current style.
             .FontStyle = If(italic = True,

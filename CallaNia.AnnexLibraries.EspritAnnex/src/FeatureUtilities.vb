@@ -967,10 +967,10 @@ Public Class FeatureUtilities
         Dim firstCenter As EspritGeometry.ComPoint = ComGeometryUtilities.CComPoint(firstArc.CenterPoint)
         Dim firstNormal As EspritGeometry.ComVector = ComGeometryUtilities.GetNormal(firstArc)
         For index As Integer = 2 To .Count
-          Dim currentArc As EspritGeometry.ComArc = TryCast(.Item(index), EspritGeometry.ComArc)
+          Dim currentArc As Esprit.Arc = TryCast(.Item(index), Esprit.Arc)
           If currentArc Is Nothing Then Return False
           If Not EspritAnnex.SystemToleranceProvider.EqualWithinTolerance(firstArc.Radius, currentArc.Radius) Then Return False
-          Dim currentCenter As EspritGeometry.ComPoint = ComGeometryUtilities.CComPoint(DirectCast(currentArc.CenterPoint, EspritGeometry.ComPoint))
+          Dim currentCenter As EspritGeometry.ComPoint = ComGeometryUtilities.CComPoint(currentArc.CenterPoint)
           If Not firstCenter.IsSameTolerance(currentCenter, EspritAnnex.SystemToleranceProvider.DefaultSystemTolerance.Value) Then Return False
           Dim currentNormal As EspritGeometryBase.IComVector = ComGeometryUtilities.GetNormal(currentArc)
           If Not firstNormal.IsSameTolerance(currentNormal, EspritAnnex.SystemToleranceProvider.DefaultSystemTolerance.Value) Then Return False

@@ -1051,13 +1051,11 @@ Public Class GraphicObjectUtilities
                     ByVal graphicObject As ESPRIT.IGraphicObject
                     ) As Boolean
         Select Case graphicObject.GraphicObjectType
-            ' This list does not match TryReverse. TurningProfile is listed here but not handled
-            ' there, and FeatureChain is handled there but not listed here. Reversible returning
-            ' True therefore does not guarantee that TryReverse reverses the object.
+            ' The same types that TryReverse reverses.
             Case EspritConstants.espGraphicObjectType.espSegment,
                  EspritConstants.espGraphicObjectType.espFeaturePtop,
                  EspritConstants.espGraphicObjectType.espCurve,
-                 EspritConstants.espGraphicObjectType.espTurningProfile
+                 EspritConstants.espGraphicObjectType.espFeatureChain
                 Return True
             Case Else
                 ' Noop

@@ -85,9 +85,8 @@ Public Class OutputWindowUtilities
 
             ' Change the font...
             .FontFamily = newFontName
-            ' The size is assigned even when it was omitted, in which case 0 is passed to the
-            ' output window.
-            .FontSize = newFontSize
+            ' An omitted size leaves the output window's size as it is.
+            If newFontSize <> 0 Then .FontSize = newFontSize
             .FontStyle = If(italic, espFontStyle.espFontStyleItalic, espFontStyle.espFontStyleNormal)
             .FontWeight = If(bold, espFontWeight.espFontWeightBold, espFontWeight.espFontWeightNormal)
 

@@ -47,9 +47,9 @@ Public Class ToolUtilitiesActive
     ''' <param name="returnStationID">The free station.</param>
     ''' <returns>True if a free station is found.</returns>
     Public Shared Function HasAvailableStation(ByVal stationSearchOrder As EspritConstants.espSortOrder, Optional ByRef turretID As Integer = Nothing, Optional ByRef returnStationID As Integer = Nothing) As Boolean
-        ' Any order other than espSortOrderAscending goes through the two-argument overload, which
-        ' passes the same arguments to ToolUtilities.HasAvailableStation.
-        If stationSearchOrder <> EspritConstants.espSortOrder.espSortOrderAscending Then Return HasAvailableStation(turretID, returnStationID) Else Return ToolUtilities.HasAvailableStation(DocumentManagerBase.ActiveDocument, turretID, returnStationID)
+        ' Any order other than espSortOrderAscending goes through the two-argument overload;
+        ' espSortOrderAscending is passed on to ToolUtilities.HasAvailableStation.
+        If stationSearchOrder <> EspritConstants.espSortOrder.espSortOrderAscending Then Return HasAvailableStation(turretID, returnStationID) Else Return ToolUtilities.HasAvailableStation(DocumentManagerBase.ActiveDocument, stationSearchOrder, turretID, returnStationID)
     End Function
 
     ''' <summary>Determines if a tool was found for technology's primary tool ID parameter.</summary>

@@ -6,8 +6,9 @@ Imports CallaNia.AnnexLibraries.EspritAnnex
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' Saved suppression configurations (ConfigurationManager) on a document the host opens, and
-''' the start renumbering of point features (FeatureUtilities.ChangeStartElement).
+''' Saved suppression configurations (ConfigurationManager) on a document the host opens, the
+''' start renumbering of point features (FeatureUtilities.ChangeStartElement), reversible
+''' feature chains, and the output window's font.
 ''' </summary>
 Public Class ConfigurationAndFeatureTests
 
@@ -79,6 +80,25 @@ Public Class ConfigurationAndFeatureTests
         Dim featurePtop As New Esprit.FeaturePtop()
         featurePtop.Add(New Esprit.Point(1, 0, 0))
         Assert.Throws(Of ArgumentOutOfRangeException)(Sub() FeatureUtilities.ChangeStartElement(featurePtop, 2))
+    End Sub
+
+    <Fact>
+    Public Sub AFeatureChainIsReversible()
+        Dim chain As New Esprit.FeatureChain()
+        Assert.True(GraphicObjectUtilities.Reversible(chain))
+        Assert.True(GraphicObjectUtilities.TryReverse(chain))
+    End Sub
+
+    <Fact>
+    Public Sub ChangeFontWithoutASizeKeepsTheSize()
+        OpenDocumentWithTwoOperations()
+        EspritManager.OutputWindow.FontSize = 12
+        OutputWindowUtilities.ChangeFont("Consolas")
+        Assert.Equal("Consolas", EspritManager.OutputWindow.FontFamily)
+        Assert.Equal(12.0, EspritManager.OutputWindow.FontSize)
+        Dim manager As New ApplicationManager(EspritManager.Application)
+        OutputWindowUtilitiesActive.ChangeFont("Arial")
+        Assert.Equal(12.0, ApplicationManager.ActiveOutputWindow.FontSize)
     End Sub
 
 End Class
